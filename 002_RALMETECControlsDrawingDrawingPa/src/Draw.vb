@@ -251,7 +251,7 @@ Public Class GraphicFunctions
 End Class
 
 Public Class win32api
-	Public Declare Auto Sub CopyArrayTo Lib "KERNEL32.DLL" Alias "RtlMoveMemory" (ByVal hpvDest As [Integer], ByVal hpvSource() As [Byte], ByVal cbCopy As [Integer])
+	Public Declare Auto Sub CopyArrayTo Lib "KERNEL32.DLL" Alias "RtlMoveMemory" (ByVal hpvDest As Integer, ByVal hpvSource() As [Byte], ByVal cbCopy As Integer)
 	Public Sub New()
 		MyBase.New()
 	End Sub

@@ -206,12 +206,12 @@ Public Class FilePicker
 
     Private Sub AddIcon(ByVal Path As String, ByVal ImageKey As String)
         Dim i As System.Drawing.Image
-        Dim ic As System.Drawing.Icon = RALMETECIcon.ExtractIcon(Path, RALMETEC.Graphics.BraleNex.enumIconSize.Small, 0)
+        Dim ic As System.Drawing.Icon = RALMETECIcon.ExtractIcon(Path, RALMETEC.Graphics.BraleNex.enumIconSize.IconSize_16, 0)
         i = ic.ToBitmap
         ic.Dispose()
         Me.ImageList16.Images.Add(i)
 
-        ic = RALMETECIcon.ExtractIcon(Path, RALMETEC.Graphics.BraleNex.enumIconSize.Large, 0)
+        ic = RALMETECIcon.ExtractIcon(Path, RALMETEC.Graphics.BraleNex.enumIconSize.IconSize_32, 0)
         i = ic.ToBitmap
         ic.Dispose()
         Me.ImageList32.Images.Add(i)
@@ -570,7 +570,7 @@ Public Class FilePicker
         Me.FilePicture.Width = 32
         Me.FilePicture.Height = 32
         Me.FilePicture.Image = RALMETECIcon.ExtractIconByType( _
-            FilePath, RALMETEC.Graphics.BraleNex.SHGFIIconSize.Large).ToBitmap
+            FilePath, RALMETEC.Graphics.BraleNex.SHGFIIconSize.IconSize_Large).ToBitmap
         Me.lblFilePath.Text = FilePath
         Try
             Me.lblFileTitle.Text = FilePath.Substring(FilePath.LastIndexOf("\") + FilePath.LastIndexOf("/") + 2)
