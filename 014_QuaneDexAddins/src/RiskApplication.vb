@@ -376,7 +376,7 @@ Friend Class RiskApplication
     ''' Unlike ReportItemAdded, this does not set IsDirty.
     ''' </summary>
     Private Sub _Items_AfterNewItemAdded(ByVal Key As String) Handles _Items.AfterNewItemAdded
-        RaiseEvent OnItemAdded(CType(_Items.Items(Key), RiskRenderableBase))
+        RaiseEvent OnItemAdded(CType(_Items.Items.Item(Key), RiskRenderableBase))
     End Sub
 
     Friend Sub Clear()
@@ -448,6 +448,19 @@ Friend Class RiskApplication
 
         Return ds
     End Function
+
+    ''' <summary>
+    ''' Clears what a load replaces: the groups and items, the selection and the active group.
+    ''' </summary>
+    Friend Sub Reset()
+        CurrentEditingItem = Nothing
+        With Items
+            .DeSelectAll()
+            .DrawnItems.Clear()
+            .Clear()
+            .ActiveItemKey = Nothing
+        End With
+    End Sub
 
     Friend Function SaveState() As DataSet
         Dim ds As System.Data.DataSet

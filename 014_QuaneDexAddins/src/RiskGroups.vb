@@ -184,7 +184,7 @@ Public Class RiskGroups
     Friend Function ClipBoardFormatIsValid() As Boolean
         Dim d As DataObject
         d = Windows.Forms.Clipboard.GetDataObject
-        Return d.GetDataPresent(ClipBoardType())
+        Return d IsNot Nothing AndAlso d.GetDataPresent(ClipBoardType())
 
 
     End Function
@@ -429,8 +429,8 @@ Public Class RiskGroups
         ' Falls back to the first group, and only if there is none creates a new group.
         If rk Is Nothing Then
 
-            If Items(0) Then
-                rk = CType(Items.Item(0), RiskGroup)
+            If Items(1) Then
+                rk = CType(Items.Item(1), RiskGroup)
             End If
 
             If rk Is Nothing Then

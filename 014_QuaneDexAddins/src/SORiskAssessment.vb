@@ -271,9 +271,9 @@ Partial Public NotInheritable Class SORiskAssessment
         gr.DrawString(CartonText, New RiskItem().Style.Font, New SolidBrush(Color.Black), 0, 0)
 
         Select Case eP.Mode
-            Case Addin.Arguments.SOPrintArguments.PrintMode.SOPrintImmediate
+            Case QuaneDex.Addin.Arguments.SOPrintArguments.PrintMode.SOPrintImmediate
                 mProvider.PrintImage(img, AddIn.Title)
-            Case Addin.Arguments.SOPrintArguments.PrintMode.SOPrintPreview
+            Case QuaneDex.Addin.Arguments.SOPrintArguments.PrintMode.SOPrintPreview
                 mProvider.PrintPreviewImage(img, AddIn.Title)
         End Select
     End Sub
@@ -617,6 +617,16 @@ Partial Public NotInheritable Class SORiskAssessment
 
     End Sub
 
+    Private Sub _App_OnScrollIntoView(ByVal e As RiskRenderableBase) Handles _App.OnScrollIntoView
+        ' A paint lays out every group and every item of an expanded group, drawn or not, so
+        ' CurrentBounds then says where the item stands against the visible area.
+        Workspace.Refresh()
+        If VScrollBar1.Visible And (e.CurrentBounds.Top < 0 Or e.CurrentBounds.Bottom > Workspace.Height) Then
+            VScrollBar1.Value = Math.Max(0, Math.Min(VScrollBar1.Maximum - VScrollBar1.LargeChange + 1, VScrollBar1.Value + e.CurrentBounds.Top))
+            Workspace.Refresh()
+        End If
+    End Sub
+
     Private Sub _App_OnRedraw() Handles _App.OnRedraw
         Workspace.Invalidate()
     End Sub
@@ -725,6 +735,11 @@ Partial Public NotInheritable Class SORiskAssessment
         _App.Redraw()
     End Sub
 
+    Private Sub EditRiskMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim mForm As New frmFactorManager
+        mForm.StartUp(_App, CType(CType(sender, MenuItem).Tag, RiskItem))
+    End Sub
+
     Private Sub _App_OnShowContextMenu(ByVal c As QuaneDex.Addins.RiskApplication.EnumContextMenu, ByVal e As QuaneDex.Addins.RiskRenderableBase) Handles _App.OnShowContextMenu
         Select Case c
             Case QuaneDex.Addins.RiskApplication.EnumContextMenu.Factor
@@ -739,6 +754,10 @@ Partial Public NotInheritable Class SORiskAssessment
                     AddHandler mMenuItem.Click, AddressOf FactorMenu_Click
                     mContext.MenuItems.Add(mMenuItem)
                 Next
+                Dim mEditRisk As New MenuItem("Edit Risk")
+                mEditRisk.Tag = mItem
+                AddHandler mEditRisk.Click, AddressOf EditRiskMenu_Click
+                mContext.MenuItems.Add(mEditRisk)
                 ' A new menu is built for each request, with the click handler attached to each of
                 ' its entries.
                 mContext.Show(Workspace, MouseDownPoint)

@@ -1,0 +1,103 @@
+' The Risk Assessment add-in's jobs, run from the host window. Workspace points below are those of
+' a new assessment: the group "New Group" at y 1-25 with its three expanded items at y 28, 106 and
+' 184 (78 high), then three "New Risk Group" groups at y 261, 287 and 313.
+Public Class RiskAssessmentTests
+    Implements IDisposable
+
+    Private Host As QuaneDexHost.HostForm = Start("SORiskAssessment")
+    Private Addin As QuaneDex.Addins.SORiskAssessment = CType(Host.Addin, QuaneDex.Addins.SORiskAssessment)
+    Private Workspace As Control = Addin.Workspace
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Host.Close()
+    End Sub
+
+    Private Function Titles(ByVal Table As String) As String()
+        Return Rows(Host, Table).Cast(Of DataRow).Select(Function(r) CStr(r("Title"))).ToArray
+    End Function
+
+    ''' <summary>The title after the workspace has painted, which updates it.</summary>
+    Private Function Title() As String
+        Workspace.Refresh()
+        Return Host.Extension.Title
+    End Function
+
+    Private Function Item(ByVal Index As Integer) As DataRow
+        Return Rows(Host, "RiskItem")(Index)
+    End Function
+
+    <Fact>
+    Public Sub ANewAssessmentHoldsThreeRiskItemsAndShowsTheTotalRisk()
+        Assert.Equal(New String() {"New Group", "New Risk Group", "New Risk Group", "New Risk Group"}, Titles("RiskGroup"))
+        Assert.Equal(3, Titles("RiskItem").Count(Function(t) t = "New Risk Item "))
+        Assert.Equal("Risk Assessment -  0% Risk", Title)
+        Assert.False(Host.CommandEnabled(appEditCopy))
+        Click(Workspace, 100, 40)
+        Assert.True(Host.CommandEnabled(appEditCopy))
+    End Sub
+
+    <Fact>
+    Public Sub GroupsAndRiskItemsAreAddedFromTheToolbarAndTheContextMenu()
+        Raise(Addin.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(Addin.btnAddGroup))
+        Addin.MenuAddGroup.PerformClick()
+        Raise(Addin.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(Addin.btnNew))
+        Addin.MenuAddRiskItem.PerformClick()
+        Assert.Equal(6, Titles("RiskGroup").Length)
+        Assert.Equal(5, Titles("RiskItem").Length)
+    End Sub
+
+    <Fact>
+    Public Sub AClickSelectsAndAnAltClickAddsToTheSelection()
+        Click(Workspace, 100, 40)
+        Click(Workspace, 100, 120)
+        Raise(Addin.WorkSpace2, "OnKeyDown", New KeyEventArgs(Keys.Alt Or Keys.Menu))
+        Click(Workspace, 100, 200)
+        Raise(Addin.WorkSpace2, "OnKeyUp", New KeyEventArgs(Keys.Menu))
+        Host.RunCommand(appEditDelete)
+        Assert.Equal(1, Titles("RiskItem").Length)
+    End Sub
+
+    <Fact>
+    Public Sub TheBoxADoubleClickAndTheMenuExpandAndCollapse()
+        Click(Workspace, 44, 39)
+        Assert.False(CBool(Item(0)("Expanded")))
+        DoubleClick(Workspace, 300, 110)
+        Assert.False(CBool(Item(1)("Expanded")))
+        Addin.MenuExapndAll.PerformClick()
+        Assert.True(Rows(Host, "RiskItem").Cast(Of DataRow).All(Function(r) CBool(r("Expanded"))))
+        Addin.MenuCollaspeAll.PerformClick()
+        Assert.False(Rows(Host, "RiskGroup").Cast(Of DataRow).Any(Function(r) CBool(r("Expanded"))))
+    End Sub
+
+    <Fact>
+    Public Sub ATitleIsRenamedInPlaceAndAnEmptiedTitleBecomesNewRiskItem()
+        DoubleClick(Workspace, 75, 36)
+        Assert.True(Addin.TextItemEditor.Visible)
+        Addin.TextItemEditor.Text = "Flood"
+        Click(Workspace, 500, 500)
+        Assert.Equal("Flood", Item(0)("Title"))
+        Click(Workspace, 75, 114)
+        Addin.MenuRename.PerformClick()
+        Addin.TextItemEditor.Text = ""
+        Click(Workspace, 500, 500)
+        Assert.Equal("New Risk Item", Item(1)("Title"))
+    End Sub
+
+    <Fact>
+    Public Sub RankFactorAndActivationSetTheWeightedTotalRisk()
+        Drag(Workspace, 141, 76, 161, 76)
+        Assert.Equal(80, CInt(Item(0)("Rank")))
+        Assert.EndsWith(" 27% Risk", Title)
+        ' The factor menu lists 0 to 10 and Edit Risk; the fourth entry is 3.
+        PressKeysSoon("Down Down Down Down Return")
+        Click(Workspace, 240, 75)
+        Assert.Equal(3, CInt(Item(0)("Factor")))
+        Assert.EndsWith(" 48% Risk", Title)
+        Click(Workspace, 300, 120)
+        Addin.MenuDeactivate.PerformClick()
+        Assert.False(CBool(Item(1)("Enabled")))
+        Assert.EndsWith(" 60% Risk", Title)
+        Addin.MenuActivate.PerformClick()
+        Assert.EndsWith(" 48% Risk", Title)
+    End Sub
+End Class
