@@ -100,4 +100,98 @@ Public Class RiskAssessmentTests
         Addin.MenuActivate.PerformClick()
         Assert.EndsWith(" 48% Risk", Title)
     End Sub
+
+    <Fact>
+    Public Sub CopyCutPasteDeleteAndSelectAll()
+        Click(Workspace, 300, 10)
+        Host.RunCommand(appEditCopy)
+        Host.RunCommand(appEditPaste)
+        Assert.Equal(5, Titles("RiskGroup").Length)
+        Assert.Equal(6, Titles("RiskItem").Length)
+        ' An item whose group was not copied is pasted into the active group.
+        Click(Workspace, 300, 120)
+        Host.RunCommand(appEditCut)
+        Assert.Equal(5, Titles("RiskItem").Length)
+        Host.RunCommand(appEditPaste)
+        Assert.Equal(6, Titles("RiskItem").Length)
+        Click(Workspace, 300, 40)
+        Raise(Addin.WorkSpace2, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+        Click(Workspace, 300, 40)
+        Raise(Addin.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(Addin.btnRemove))
+        Assert.Equal(4, Titles("RiskItem").Length)
+        Host.RunCommand(appEditSelectAll)
+        Host.RunCommand(appEditDelete)
+        Assert.Empty(Titles("RiskGroup"))
+    End Sub
+
+    <Fact>
+    Public Sub ASavedAssessmentReopensTheSame()
+        Addin.TextBox1.Text = "Plant"
+        Drag(Workspace, 141, 76, 161, 76)
+        Click(Workspace, 44, 117)
+        Dim Path As String = IO.Path.GetTempFileName
+        Host.SaveFile(Path)
+        Dim Saved As String = Host.SaveData.GetXml
+        Dim Reopened As QuaneDexHost.HostForm = Start("SORiskAssessment")
+        Reopened.OpenFile(Path)
+        Application.DoEvents()
+        Assert.Equal(Saved, Reopened.SaveData.GetXml)
+        Assert.StartsWith("Plant - ", Reopened.Extension.Title)
+        Reopened.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TheSaveImageCommandExportsHtmlXmlAndText()
+        Dim Path As String = IO.Path.GetTempFileName
+        For Each Format As Integer In New Integer() {1, 2, 3}
+            AnswerFileDialog(Path & Format, Format)
+            Host.RunCommand(appFileSaveImage)
+        Next
+        Assert.StartsWith("<html>", IO.File.ReadAllText(Path & "1"))
+        Assert.Contains("<RiskItem>", IO.File.ReadAllText(Path & "2"))
+        Assert.Contains("   New Risk Item  - 0% Risk  [ 1 x Factor ]", IO.File.ReadAllText(Path & "3"))
+        Host.RenderHTML(Path & "page")
+        Assert.Contains("Risk Assessment Risk Summary", IO.File.ReadAllText(Path & "page"))
+    End Sub
+
+    <Fact>
+    Public Sub SpellCheckCorrectsGroupAndItemTitles()
+        DoubleClick(Workspace, 45, 10)
+        Addin.TextItemEditor.Text = "Elektric Failyre"
+        DoubleClick(Workspace, 75, 36)
+        Addin.TextItemEditor.Text = "Mashine"
+        Click(Workspace, 500, 500)
+        Host.RunCommand(appEditSpellCheck)
+        Assert.Equal("Electric Failure", Titles("RiskGroup")(0))
+        Assert.Equal("Machine", Titles("RiskItem")(0))
+    End Sub
+
+    <Fact>
+    Public Sub FindSelectsTheMatchesAndScrollsThemIntoView()
+        For i As Integer = 1 To 8
+            Addin.MenuAddRiskItem.PerformClick()
+        Next
+        Assert.Equal(0, SelectedGroupEdge())
+        Host.Find("risk group")
+        Assert.True(Addin.VScrollBar1.Value > 0)
+        ' Three selected groups, each outlined in dark blue along its straight left edge.
+        Assert.InRange(SelectedGroupEdge(), 3 * 10, 3 * 24)
+    End Sub
+
+    ''' <summary>The number of dark blue pixels on the left edge of the painted groups.</summary>
+    Private Function SelectedGroupEdge() As Integer
+        Dim Image As New Bitmap(Workspace.Width, Workspace.Height)
+        Workspace.DrawToBitmap(Image, Workspace.ClientRectangle)
+        Return Enumerable.Range(0, Image.Height).Count(Function(y) Image.GetPixel(1, y).ToArgb = Color.DarkBlue.ToArgb)
+    End Function
+
+    <Fact>
+    Public Sub TypedOrDroppedTextBecomesTheSubject()
+        Addin.TextBox1.Text = "Plant"
+        Assert.StartsWith("Plant - ", Title)
+        Dim Data As New DataObject(DataFormats.Text, "Warehouse")
+        Raise(Addin.TextBox1, "OnDragDrop", New DragEventArgs(Data, 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
+        Assert.StartsWith("Warehouse - ", Title)
+        Assert.Equal("Warehouse", Rows(Host, "Subject")(0)("Subject"))
+    End Sub
 End Class

@@ -17,8 +17,12 @@ Module Ui
         m.Invoke(c, New Object() {e})
     End Sub
 
-    ''' <summary>Moves the mouse to the point and presses and releases the button there.</summary>
+    ''' <summary>
+    ''' Moves the mouse to the point of the painted control and presses and releases the button
+    ''' there.
+    ''' </summary>
     Public Sub Click(ByVal c As Control, ByVal x As Integer, ByVal y As Integer, Optional ByVal Button As MouseButtons = MouseButtons.Left)
+        c.Refresh()
         Raise(c, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
         Raise(c, "OnMouseDown", New MouseEventArgs(Button, 1, x, y, 0))
         Raise(c, "OnClick", EventArgs.Empty)
@@ -31,6 +35,7 @@ Module Ui
     End Sub
 
     Public Sub Drag(ByVal c As Control, ByVal x As Integer, ByVal y As Integer, ByVal ToX As Integer, ByVal ToY As Integer)
+        c.Refresh()
         Raise(c, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
         Raise(c, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
         Raise(c, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, ToX, ToY, 0))

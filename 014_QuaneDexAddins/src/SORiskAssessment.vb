@@ -497,6 +497,8 @@ Partial Public NotInheritable Class SORiskAssessment
     Private Sub WorkSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Workspace.Paint
         Dim mRenderArgs As New RenderArgment
         Dim TotalHeight As Integer = _App.Items.GetTotalHeight
+        ' Lowering Maximum below can pull Value down with it, so the position is put back below.
+        Dim ScrollPosition As Integer = VScrollBar1.Value
         With VScrollBar1
             .Minimum = 0
             ' Maximum is reset on every paint, so the += below never builds up across repaints.
@@ -513,6 +515,7 @@ Partial Public NotInheritable Class SORiskAssessment
                 ' LargeChange back lets the thumb reach about TotalHeight - Height, so the last
                 ' row can be scrolled into view. With the numbers above, 1067 - 267 + 1 = 801.
                 VScrollBar1.Maximum += VScrollBar1.LargeChange
+                VScrollBar1.Value = Math.Max(0, Math.Min(ScrollPosition, VScrollBar1.Maximum - VScrollBar1.LargeChange + 1))
                 .ScrollValue = VScrollBar1.Value
                 ' The drawing area is narrowed by the scroll bar's width so items are not painted
                 ' under it.

@@ -89,6 +89,7 @@ Public Class HostForm
         Load.AddinData = New DataSet
         Load.AddinData.ReadXml(Path, XmlReadMode.ReadSchema)
         Addin.RaiseDataLoadRequest(Load)
+        Addin.RaiseAfterAllLoadEventsComplete()
         FilePath = Path
         Dirty = False
         ShowTitle()
