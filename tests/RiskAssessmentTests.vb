@@ -194,4 +194,40 @@ Public Class RiskAssessmentTests
         Assert.StartsWith("Warehouse - ", Title)
         Assert.Equal("Warehouse", Rows(Host, "Subject")(0)("Subject"))
     End Sub
+    <Fact>
+    Public Sub TheTextSummaryIsPrintedAndPreviewed()
+        ' The default printer is CUPS's PDF printer, which writes each job to ~/PDF.
+        Dim Folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim Before As Integer = If(IO.Directory.Exists(Folder), IO.Directory.GetFiles(Folder).Length, 0)
+        Host.Print(QuaneDex.Addin.Arguments.SOPrintArguments.PrintMode.SOPrintImmediate)
+        Dim Waited As Integer = 0
+        While Waited < 30000 AndAlso Not (IO.Directory.Exists(Folder) AndAlso IO.Directory.GetFiles(Folder).Length > Before)
+            Threading.Thread.Sleep(500)
+            Waited += 500
+        End While
+        Assert.True(IO.Directory.GetFiles(Folder).Length > Before)
+        Dim Previewed As PrintPreviewDialog = Nothing
+        WhenDialogOpens(Sub(f)
+                            Previewed = CType(f, PrintPreviewDialog)
+                            f.Close()
+                        End Sub)
+        Host.Print(QuaneDex.Addin.Arguments.SOPrintArguments.PrintMode.SOPrintPreview)
+        Assert.Equal(Host.Extension.Title, Previewed.Document.DocumentName)
+    End Sub
+
+    <Fact>
+    Public Sub TheRiskFactorManagerChangesTheFactorPointsThatAreSaved()
+        WhenDialogOpens(Sub(f)
+                            Dim Graph As Control = CType(f, QuaneDex.Addins.frmFactorManager).WorkSpace
+                            Dim Shape As New QuaneDex.Addins.RiskItem
+                            Dim Grip As Point = Shape.GetCurvePoints(Shape.GetFactorGraphBounds(Graph.Bounds))(0)
+                            ' The top of the graph is factor 10 and three quarters down is 0.
+                            Drag(Graph, Grip.X, Grip.Y, Grip.X, CInt(Graph.Height * 0.75 / 2))
+                            f.Close()
+                        End Sub)
+        ' The factor menu lists 0 to 10, then Edit Risk.
+        PressKeysSoon("Down Down Down Down Down Down Down Down Down Down Down Down Return")
+        Click(Workspace, 240, 75)
+        Assert.StartsWith("0,5;25,1;", CStr(Item(0)("FactorPointsList")))
+    End Sub
 End Class
