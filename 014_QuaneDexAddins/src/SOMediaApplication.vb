@@ -68,7 +68,7 @@ Friend Class SOMediaApplication
         For Each LI In lv.Items
             ' Checked state is copied from the list view back to each item before the order is
             ' synced.
-            Items(LI.Tag).Checked = LI.Checked
+            Items(CStr(LI.Tag)).Checked = LI.Checked
             ' Keys are joined with commas and split again, so this relies on keys holding no
             ' comma.
             If KeyList = Nothing Then KeyList = LI.Tag Else KeyList = KeyList & "," & LI.Tag
@@ -719,7 +719,7 @@ Friend Class SOMediaApplication
         ' URL sources get the file name, then "@", then the protocol and host.
         ' ForceReturnBaseFilename overrides this with GetTheBase.
         If u.IsUrl(iImg.src) And Not ForceReturnBaseFilename Then
-            T = u.GetFileNameFromPath(iImg.src) & "@" & u.GetProtocolAndHost(iImg.src)
+            T = u.GetFileNameFromPath(iImg.src) & "@" & u.GetProtocolAndHostFromURL(iImg.src)
         End If
         If ForceReturnBaseFilename Then T = u.GetTheBase(iImg.src)
         Return T
@@ -746,10 +746,10 @@ Friend Class SOMediaApplication
         Select Case e.Commandkey
             Case "NewMediaItemAdded"
                 Select Case e.ReturnMode
-                    Case QuaraNor.UndoRedoUnit.StateMode.Redo
+                    Case QuaraNor.UndoRedoUnit.StateMode.RedoMode
                         o.CopyFrom(e.GetState)
                         Add(o, False)
-                    Case QuaraNor.UndoRedoUnit.StateMode.undo
+                    Case QuaraNor.UndoRedoUnit.StateMode.UndoMode
                         o.CopyFrom(e.GetState)
                         ' Undoing an add and redoing a removal only mark the item and set
                         ' ItemsRequireRemoving. The actual removal is left to whoever reads that
@@ -765,11 +765,11 @@ Friend Class SOMediaApplication
             Case "MediaItemRemoved"
 
                 Select Case e.ReturnMode
-                    Case QuaraNor.UndoRedoUnit.StateMode.Redo
+                    Case QuaraNor.UndoRedoUnit.StateMode.RedoMode
                         o.CopyFrom(e.GetState)
                         RemoveItem(o.Key, False, True)
                         ItemsRequireRemoving = True
-                    Case QuaraNor.UndoRedoUnit.StateMode.undo
+                    Case QuaraNor.UndoRedoUnit.StateMode.UndoMode
                         Add(e.GetState, False)
                 End Select
         End Select
@@ -836,7 +836,7 @@ Friend Class SOMediaApplication
             Dim m As SOMediaItem
             ' Only the first selected item is used. With no selection this throws, the error is
             ' caught, and the clipboard is left unchanged.
-            m = Items(l.SelectedItems(0).Tag)
+            m = Items(CStr(l.SelectedItems(0).Tag))
             d.SetData(DataFormats.Text, m.MediaLocation)
             If Not d Is Nothing Then
                 ' Passing True keeps the data on the clipboard after the application exits.
@@ -853,7 +853,7 @@ Friend Class SOMediaApplication
             For Each i As System.Windows.Forms.ListViewItem In l.SelectedItems
                 ' Copies get new keys, and the list is offered as HTML, a native text form,
                 ' display text and CSV. Returns Nothing when nothing is selected or on error.
-                Dim o As SOMediaItem = Items.Item(i.Tag).CopyTo
+                Dim o As SOMediaItem = Items.Item(CStr(i.Tag)).CopyTo
                 o.Key = Items.CreateGUID
                 llist.Add(o)
             Next
