@@ -31,14 +31,14 @@ public interface __SODocuments
 /// attributes must stay identical to the matching interface method or the event bridge cannot
 /// forward the call.
 /// </summary>
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __SODocuments_BeforeClearEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __SODocuments_OnDocumentActivatedEventHandler(
       [In, Out, MarshalAs(UnmanagedType.Interface)] ref mshtml.DispHTMLDocument d);
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __SODocuments_OnRegisterDocumentCompleteEventHandler();
 
 /// <summary>
@@ -87,41 +87,41 @@ public interface __FenneVoBrowser
           [In] OLECMDEXECOPT cmdexecopt);
 }
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnBackEventHandler();
 
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnCloseDocumentEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnCloseEventHandler();
 
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnExecuteEventHandler(
       [In] OLECMDID cmdID,
       [In] OLECMDEXECOPT cmdexecopt);
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnForwardEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnHomeEventHandler();
 
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnIsBusyRequestEventHandler(
       [In, Out] ref bool Response);
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnNavigateEventHandler(
       [In, MarshalAs(UnmanagedType.BStr)] string URL);
 
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnRefreshEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnStopEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoBrowser_OnWriteInEventHandler(
       [In, MarshalAs(UnmanagedType.BStr)] string TextString);
 
@@ -318,75 +318,75 @@ public interface __FenneVoControl
 /// <summary>
 /// Delegate for OnDocumentActivate; it has no parameters because the sink method has none.
 /// </summary>
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentActivateEventHandler();
 
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentAfterUpdateEventHandler();
 
 /// <summary>
 /// The ref bool must remain ref so a value written by a handler is carried back to the control.
 /// </summary>
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentBeforeActivateEventHandler(
       [In, Out] ref bool Cancel);
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentBeforeDeactivateEventHandler(
       [In, Out] ref bool Cancel);
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentBeforeEditfocusEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentBeforeUpdateEventHandler(
       [In, Out] ref bool Cancel);
 
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentCellChangeEventHandler();
 
 /// <summary>
 /// Same cancel contract as the sink method: set Cancel to true to suppress the click.
 /// </summary>
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentClickEventHandler(
       [In, Out] ref bool Cancel);
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentContextMenuEventHandler(
       [In, Out] ref bool Cancel);
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentControlSelectEventHandler(
       [In, Out] ref bool Cancel);
 
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentDataAvailableEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentDatasetChangedEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentDatasetCompleteEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentDeactivateEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentDoubleClickEventHandler(
       [In, Out] ref bool Cancel);
 
-[TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentDragStartEventHandler(
       [In, Out] ref bool Cancel);
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentErrorUpdateEventHandler(
       [In, Out] ref bool Cancel);
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentFocusInEventHandler();
 
-[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+[ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentFocusoutEventHandler();
 }

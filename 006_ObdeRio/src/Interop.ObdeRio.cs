@@ -2673,7 +2673,7 @@ namespace ObdeRio
 		{
             // Runs the finalizer's cleanup now; the next line then stops the GC from running it a
             // second time.
-            this.Finalize();
+            this.Cleanup();
             GC.SuppressFinalize(this);
 		}
 

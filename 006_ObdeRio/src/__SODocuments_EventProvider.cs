@@ -222,7 +222,7 @@ namespace ObdeRio
 
         public void Dispose()
         {
-            this.Finalize();
+            this.Cleanup();
             GC.SuppressFinalize(this);
         }
     }

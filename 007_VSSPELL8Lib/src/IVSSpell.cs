@@ -6,7 +6,7 @@ namespace VSSPELL8Lib {
     [System.Runtime.InteropServices.ComImport]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FDual | System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
     [System.Runtime.InteropServices.GuidAttribute("3BBD30C1-E467-4EC9-9DC4-8A8D22E85FE0")]
-    public interface IVSSpell {
+    public partial interface IVSSpell {
         /// <summary>
         /// DispId -552 is the standard DISPID_ABOUTBOX; the member is hidden from type-library
         /// browsers.

@@ -32,6 +32,9 @@ Namespace mshtml
         End Function
     End Class
 
+    Public Interface DispHTMLDocument
+    End Interface
+
     Public Class HTMLDocumentClass
         Public frames As New FramesCollection
         Public activeElement As IHTMLElement
