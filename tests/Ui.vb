@@ -13,7 +13,7 @@ Module Ui
 
     ''' <summary>Calls a control's protected On... method, as the window system does.</summary>
     Public Sub Raise(ByVal c As Control, ByVal Method As String, ByVal e As EventArgs)
-        Dim m As Reflection.MethodInfo = c.GetType.GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim m As Reflection.MethodInfo = c.GetType.GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {e.GetType}, Nothing)
         m.Invoke(c, New Object() {e})
     End Sub
 
@@ -89,6 +89,15 @@ Module Ui
                             CType(f.AcceptButton, Button).PerformClick()
                         End Sub)
     End Sub
+
+    ''' <summary>Presses the button of a dialog that shows Text.</summary>
+    Public Sub Press(ByVal Dialog As Form, ByVal Text As String)
+        AllControls(Dialog).OfType(Of Button).First(Function(b) b.Text = Text).PerformClick()
+    End Sub
+
+    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(AllControls(k)))
+    End Function
 
     Public Function Rows(ByVal Host As QuaneDexHost.HostForm, ByVal Table As String) As DataRowCollection
         Return Host.SaveData.Tables(Table).Rows

@@ -126,7 +126,7 @@ Public Class DrawingPad
 			.SetMouseState(e)
 			.Draw(m_Graphics)
 			DrawImage(m_Bitmap)
-			_ImageChanged = True
+			If .IsDrawing Then _ImageChanged = True
 		End With
 	End Sub
 	Public Property Shape() As DrawingApplication.EnumShapeStyle Implements DrawingInterface.Shape

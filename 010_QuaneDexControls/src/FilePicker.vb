@@ -174,9 +174,10 @@ Public Class FilePicker
                             tPage = New TabPage
                             ' Only the last path segment is stored, and BuildFiles joins it
                             ' back onto RootFolder.
-                            tPage.Tag = dir.Substring(dir.LastIndexOf("\") + 1)
+                            tPage.Tag = Path.GetFileName(dir)
                             tPage.Text = tPage.Tag
                             Me.TabControl1.TabPages.Add(tPage)
+                            Exit For
                         End If
                     Catch
                     End Try
@@ -253,7 +254,7 @@ Public Class FilePicker
         s.ImageIndex = GetListItemIcon(f)
         s.Tag = f.FullName
         Dim lsi As New ListViewItem.ListViewSubItem
-        lsi.Text = f.LastAccessTime
+        lsi.Text = f.LastWriteTime
         s.SubItems.Add(lsi)
         If s.SubItems.Count > 0 Then
             ListView1.Items.Add(s)
