@@ -1,0 +1,85 @@
+' RALMETEC.Graphics and QuaneDex.Manager's image list.
+Public Class GraphicsTests
+    Private Folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath, IO.Path.GetRandomFileName)).FullName
+
+    ''' <summary>A 200x100 picture, red on the left half and blue on the right, saved as PNG.</summary>
+    Private Function Picture() As String
+        Dim Path As String = IO.Path.Combine(Folder, "source.png")
+        Using b As New Bitmap(200, 100), g As Graphics = Graphics.FromImage(b)
+            g.FillRectangle(Brushes.Red, 0, 0, 100, 100)
+            g.FillRectangle(Brushes.Blue, 100, 0, 100, 100)
+            b.Save(Path, Imaging.ImageFormat.Png)
+        End Using
+        Return Path
+    End Function
+
+    <Fact>
+    Public Sub AnImageIsCroppedResizedOverlaidDrawnOnAndSavedInEachFormat()
+        Using Ops As New RALMETEC.Graphics.GraphicsOperations
+            Assert.True(Ops.LoadSourceImage(Picture))
+            Dim Cropped As Bitmap = CType(Ops.CropImage(Ops.SourceImg, New Rectangle(100, 0, 50, 40)), Bitmap)
+            Assert.Equal(New Size(50, 40), Cropped.Size)
+            Assert.Equal(Color.Blue.ToArgb, Cropped.GetPixel(10, 10).ToArgb)
+            Ops.Resize(100)
+            Assert.Equal(New Size(100, 50), Ops.TargetImg.Size)
+            Ops.Resize(60, 60, True)
+            Assert.Equal(New Size(60, 30), Ops.TargetImg.Size)
+            Ops.Resize(60, 60, False)
+            Assert.Equal(New Size(60, 60), Ops.TargetImg.Size)
+            Ops.Resize(120, 80)
+            Ops.OverlayImage(Cropped, 0, 0)
+            Ops.DrawLine(New Pen(Color.Lime, 3), 0, 70, 119, 70)
+            Ops.DrawText("Hi", New Font(FontFamily.GenericSansSerif, 12), Brushes.Black, New RectangleF(60, 40, 60, 30))
+            Dim Result As Bitmap = CType(Ops.TargetImg, Bitmap)
+            Assert.Equal(Color.Blue.ToArgb, Result.GetPixel(5, 5).ToArgb)
+            Assert.Equal(Color.Lime.ToArgb, Result.GetPixel(30, 70).ToArgb)
+            For Each Format As RALMETEC.Graphics.GraphicsOperations.EnumImageTypes In [Enum].GetValues(GetType(RALMETEC.Graphics.GraphicsOperations.EnumImageTypes))
+                Ops.Save(IO.Path.Combine(Folder, "out.xyz"), Format)
+                Assert.True(Ops.IsSupportedType(Ops.LastSavedFile))
+                ' libgdiplus has no metafile encoder, so only that format writes no file here.
+                If Format <> RALMETEC.Graphics.GraphicsOperations.EnumImageTypes.EnumImageTypes_METAFILE Then Assert.True(IO.File.Exists(Ops.LastSavedFile), Ops.LastSavedFile)
+            Next
+            Assert.Equal(IO.Path.Combine(Folder, "out.Bmp"), Ops.LastSavedFile)
+            Assert.False(Ops.IsSupportedType("notes.txt"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TextIsMeasuredAndIconsAreResized()
+        Dim Measure As New RALMETEC.Graphics.TextGraphics
+        Dim g As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        Dim Narrow As Single = Measure.MeasureDisplayStringWidth(g, "ii", SystemFonts.DefaultFont).Width
+        Dim Wide As Single = Measure.MeasureDisplayStringWidth(g, "WWWW", SystemFonts.DefaultFont).Width
+        Assert.True(Wide > Narrow AndAlso Narrow > 0, Narrow & " " & Wide)
+        Dim Icons As New RALMETEC.Graphics.BraleNex
+        Assert.Equal(New Size(32, 32), Icons.ExtractIcon(SystemIcons.Information, RALMETEC.Graphics.BraleNex.enumIconSize.IconSize_32).Size)
+        Dim IconFile As String = IO.Path.Combine(Folder, "app.ICO")
+        Using Stream As IO.FileStream = IO.File.Create(IconFile)
+            SystemIcons.Information.Save(Stream)
+        End Using
+        Assert.True(Icons.IsIconFile(IconFile))
+        Assert.Equal(New Size(32, 32), Icons.ExtractIcon(IconFile, RALMETEC.Graphics.BraleNex.enumIconSize.IconSize_32).Size)
+    End Sub
+End Class
+
+Public Class ImageListTests
+    <Fact>
+    Public Sub ImagesAreKeptByNameAndIndexAndRemovingShiftsTheRest()
+        Dim List As New QuaneDex.Manager.SOImageListManager(New Size(16, 16))
+        List.Add(New Bitmap(16, 16), "Red")
+        List.Add(New Bitmap(16, 16), "RED")
+        List.Add(SystemIcons.Information, "Info")
+        List.Add(New Bitmap(16, 16), Color.White, "Blue")
+        Assert.Equal(3, List.Imagelist.Images.Count)
+        Assert.Equal(2, List.GetIndex("blue"))
+        Assert.Equal("info", List.GetKey(1))
+        Assert.NotNull(List.GetImage("Info"))
+        Assert.NotNull(List.GetImage(2))
+        List.Remove("red")
+        Assert.False(List.Exist("Red"))
+        Assert.Equal(0, List.GetIndex("Info"))
+        Assert.Equal(1, List.GetIndex("Blue"))
+        List.Clear()
+        Assert.False(List.Exist("Blue"))
+    End Sub
+End Class
