@@ -259,6 +259,8 @@ Public Class FileOperations
             'get all back files again.
             Try
                 BackupFiles = Directory.GetFiles(f, FileNameOnly & ".bk*")
+                ' Oldest first, as the numbering expects; not every file system lists in name order.
+                Array.Sort(BackupFiles)
             Catch
             End Try
 
@@ -271,7 +273,7 @@ Public Class FileOperations
                     Else
                         name = ".bk" & i + 1
                     End If
-                    If BackupFiles(i).ToLower() <> (SourceFile & name).ToLower Then
+                    If Path.GetFileName(BackupFiles(i)).ToLower() <> (FileNameOnly & name).ToLower Then
                         CopyFile(BackupFiles(i), SourceFile & name)
                         DeleteFile(BackupFiles(i))
                     End If
