@@ -228,6 +228,7 @@ Public Class FileOperations
 
         Try
             BackupFiles = Directory.GetFiles(f, FileNameOnly & ".bk*")
+            Array.Sort(BackupFiles)
         Catch
         End Try
 
