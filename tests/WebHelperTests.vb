@@ -95,5 +95,6 @@ Public Class WebControlOperationsTests
         Assert.NotNull(Hub.Icon)
         Assert.NotNull(Hub.WebControl)
         Assert.NotNull(Hub.Color)
+        Assert.NotNull(Hub.Email)
     End Sub
 End Class
