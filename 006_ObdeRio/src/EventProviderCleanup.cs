@@ -1,11 +1,35 @@
 namespace ObdeRio
 {
     using System;
+    using System.Collections;
     using System.Runtime.InteropServices;
     using System.Threading;
 
     // The finalizer and cleanup of the three event providers: every advised sink is unadvised and
     // the connection point is released, under the same lock as the add and remove methods.
+    internal static class EventProviderCleanup
+    {
+        internal static void Unadvise(object provider, ref UCOMIConnectionPoint point, ref ArrayList helpers, Func<object, int> cookie)
+        {
+            Monitor.Enter(provider);
+            try
+            {
+                if (point == null) return;
+                foreach (object helper in helpers)
+                    point.Unadvise(cookie(helper));
+                Marshal.ReleaseComObject(point);
+                point = null;
+                helpers = null;
+            }
+            catch (Exception)
+            {
+            }
+            finally
+            {
+                Monitor.Exit(provider);
+            }
+        }
+    }
 
     internal sealed partial class __FenneVoControl_EventProvider
     {
@@ -16,23 +40,7 @@ namespace ObdeRio
 
         private void Cleanup()
         {
-            Monitor.Enter(this);
-            try
-            {
-                if (m_ConnectionPoint == null) return;
-                foreach (__FenneVoControl_SinkHelper helper in m_aEventSinkHelpers)
-                    m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-                Marshal.ReleaseComObject(m_ConnectionPoint);
-                m_ConnectionPoint = null;
-                m_aEventSinkHelpers = null;
-            }
-            catch (Exception)
-            {
-            }
-            finally
-            {
-                Monitor.Exit(this);
-            }
+            EventProviderCleanup.Unadvise(this, ref m_ConnectionPoint, ref m_aEventSinkHelpers, helper => ((__FenneVoControl_SinkHelper)helper).m_dwCookie);
         }
     }
 
@@ -45,23 +53,7 @@ namespace ObdeRio
 
         private void Cleanup()
         {
-            Monitor.Enter(this);
-            try
-            {
-                if (m_ConnectionPoint == null) return;
-                foreach (__FenneVoBrowser_SinkHelper helper in m_aEventSinkHelpers)
-                    m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-                Marshal.ReleaseComObject(m_ConnectionPoint);
-                m_ConnectionPoint = null;
-                m_aEventSinkHelpers = null;
-            }
-            catch (Exception)
-            {
-            }
-            finally
-            {
-                Monitor.Exit(this);
-            }
+            EventProviderCleanup.Unadvise(this, ref m_ConnectionPoint, ref m_aEventSinkHelpers, helper => ((__FenneVoBrowser_SinkHelper)helper).m_dwCookie);
         }
     }
 
@@ -74,23 +66,7 @@ namespace ObdeRio
 
         private void Cleanup()
         {
-            Monitor.Enter(this);
-            try
-            {
-                if (m_ConnectionPoint == null) return;
-                foreach (__SODocuments_SinkHelper helper in m_aEventSinkHelpers)
-                    m_ConnectionPoint.Unadvise(helper.m_dwCookie);
-                Marshal.ReleaseComObject(m_ConnectionPoint);
-                m_ConnectionPoint = null;
-                m_aEventSinkHelpers = null;
-            }
-            catch (Exception)
-            {
-            }
-            finally
-            {
-                Monitor.Exit(this);
-            }
+            EventProviderCleanup.Unadvise(this, ref m_ConnectionPoint, ref m_aEventSinkHelpers, helper => ((__SODocuments_SinkHelper)helper).m_dwCookie);
         }
     }
 }
