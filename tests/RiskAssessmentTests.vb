@@ -89,8 +89,7 @@ Public Class RiskAssessmentTests
         Assert.Equal(80, CInt(Item(0)("Rank")))
         Assert.EndsWith(" 27% Risk", Title)
         ' The factor menu lists 0 to 10 and Edit Risk; the fourth entry is 3.
-        PressKeysSoon("Down Down Down Down Return")
-        Click(Workspace, 240, 75)
+        ChooseFromMenu("Down Down Down Down Return", Sub() Click(Workspace, 240, 75))
         Assert.Equal(3, CInt(Item(0)("Factor")))
         Assert.EndsWith(" 48% Risk", Title)
         Click(Workspace, 300, 120)
@@ -226,8 +225,7 @@ Public Class RiskAssessmentTests
                             f.Close()
                         End Sub)
         ' The factor menu lists 0 to 10, then Edit Risk.
-        PressKeysSoon("Down Down Down Down Down Down Down Down Down Down Down Down Return")
-        Click(Workspace, 240, 75)
+        ChooseFromMenu("Down Down Down Down Down Down Down Down Down Down Down Down Return", Sub() Click(Workspace, 240, 75))
         Assert.StartsWith("0,5;25,1;", CStr(Item(0)("FactorPointsList")))
     End Sub
 End Class

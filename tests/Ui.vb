@@ -43,16 +43,22 @@ Module Ui
     End Sub
 
     ''' <summary>
-    ''' Presses keys (xdotool names) a moment from now, for a popup menu that the next call opens
-    ''' and waits on.
+    ''' Runs Open, which shows a popup menu and waits on it, and picks an entry by pressing Keys
+    ''' (xdotool names), again each second until the menu has closed.
     ''' </summary>
-    Public Sub PressKeysSoon(ByVal Keys As String)
+    Public Sub ChooseFromMenu(ByVal Keys As String, ByVal Open As Action)
+        Dim Closed As Boolean = False
         Dim t As New Threading.Thread(Sub()
-                                          Threading.Thread.Sleep(1000)
-                                          Diagnostics.Process.Start("xdotool", "key " & Keys).WaitForExit()
+                                          For Attempt As Integer = 1 To 10
+                                              Threading.Thread.Sleep(1000)
+                                              If Closed Then Exit For
+                                              Diagnostics.Process.Start("xdotool", "key " & Keys).WaitForExit()
+                                          Next
                                       End Sub)
         t.IsBackground = True
         t.Start()
+        Open()
+        Closed = True
     End Sub
 
     ''' <summary>
