@@ -124,6 +124,40 @@ Public Class RiskAssessmentTests
     End Sub
 
     <Fact>
+    Public Sub TheHostsPasteIsEnabledRightAfterCopyAndInAnotherWindowWhenItIsActivated()
+        Clipboard.Clear()
+        Dim Other As QuaneDexHost.HostForm = Start("SORiskAssessment")
+        Dim Edit As ToolStripMenuItem = CType(Host.MainMenuStrip.Items(1), ToolStripMenuItem)
+        Click(Workspace, 300, 10)
+        Edit.DropDownItems(3).PerformClick()
+        Edit.DropDownItems(4).PerformClick()
+        Assert.Equal(5, Titles("RiskGroup").Length)
+        Assert.False(Other.CommandEnabled(appEditPaste))
+        ' Xvfb has no window manager to activate windows, so the activation is raised as one would.
+        Raise(Other, "OnActivated", EventArgs.Empty)
+        Assert.True(Other.CommandEnabled(appEditPaste))
+        Other.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AFileThatIsNotADocumentIsReportedAndTheOpenDocumentStays()
+        Dim Path As String = IO.Path.GetTempFileName
+        Host.SaveFile(Path)
+        Addin.TextBox1.Text = "Plant"
+        Dim NotADocument As String = IO.Path.GetTempFileName
+        IO.File.WriteAllText(NotADocument, "plain text")
+        Dim Message As String = Nothing
+        WhenDialogOpens(Sub(f)
+                            Message = f.Text
+                            f.Close()
+                        End Sub)
+        Host.OpenFile(NotADocument)
+        Assert.Equal("Open", Message)
+        Assert.Equal(Path, Host.FilePath)
+        Assert.StartsWith("Plant - ", Title)
+    End Sub
+
+    <Fact>
     Public Sub ASavedAssessmentReopensTheSame()
         Addin.TextBox1.Text = "Plant"
         Drag(Workspace, 141, 76, 161, 76)
@@ -141,6 +175,7 @@ Public Class RiskAssessmentTests
 
     <Fact>
     Public Sub TheSaveImageCommandExportsHtmlXmlAndText()
+        Drag(Workspace, 141, 76, 161, 76)
         Dim Path As String = IO.Path.GetTempFileName
         For Each Format As Integer In New Integer() {1, 2, 3}
             AnswerFileDialog(Path & Format, Format)
@@ -150,7 +185,8 @@ Public Class RiskAssessmentTests
         Assert.Contains("<RiskItem>", IO.File.ReadAllText(Path & "2"))
         Assert.Contains("   New Risk Item  - 0% Risk  [ 1 x Factor ]", IO.File.ReadAllText(Path & "3"))
         Host.RenderHTML(Path & "page")
-        Assert.Contains("Risk Assessment Risk Summary", IO.File.ReadAllText(Path & "page"))
+        Assert.Contains("Risk Assessment Risk Summary -  27% Risk", IO.File.ReadAllText(Path & "page"))
+        Assert.Contains("New Risk Item  - 80% Risk", IO.File.ReadAllText(Path & "page"))
     End Sub
 
     <Fact>
@@ -188,10 +224,11 @@ Public Class RiskAssessmentTests
     Public Sub TypedOrDroppedTextBecomesTheSubject()
         Addin.TextBox1.Text = "Plant"
         Assert.StartsWith("Plant - ", Title)
-        Dim Data As New DataObject(DataFormats.Text, "Warehouse")
+        Dim Dropped As String = "Warehouse " & New String("x"c, 190)
+        Dim Data As New DataObject(DataFormats.Text, Dropped)
         Raise(Addin.TextBox1, "OnDragDrop", New DragEventArgs(Data, 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
-        Assert.StartsWith("Warehouse - ", Title)
-        Assert.Equal("Warehouse", Rows(Host, "Subject")(0)("Subject"))
+        Assert.StartsWith(Dropped.Substring(0, 75) & " - ", Title)
+        Assert.Equal(Dropped.Substring(0, 75), Rows(Host, "Subject")(0)("Subject"))
     End Sub
     <Fact>
     Public Sub TheTextSummaryIsPrintedAndPreviewed()

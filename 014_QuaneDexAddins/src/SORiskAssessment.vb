@@ -167,11 +167,13 @@ Partial Public NotInheritable Class SORiskAssessment
                 DoSpellCheck(True)
             Case appEditCopy
                 _App.Items.Copy()
+                _App.HandleFocus()
             Case appEditCut
                 ' Cut and Delete only act while focus is on the workspace. With focus in the
                 ' subject box they do nothing, so items are not removed while the user edits text.
                 If _App.FocusMode = RiskApplication.EnumFocusMode.Workspace Then
                     _App.Items.Cut()
+                    _App.HandleFocus()
                     _App.Redraw()
                 End If
             Case appEditPaste
@@ -396,7 +398,7 @@ Partial Public NotInheritable Class SORiskAssessment
             Try
                 Dim mData As String = CStr(e.Data.GetData(DataFormats.Text))
                 Try : mData = mData.Substring(0, 75) : Catch : End Try
-                TextBox1.Text = CStr(e.Data.GetData(DataFormats.Text))
+                TextBox1.Text = mData
                 _App.UpdateTitle()
             Catch
             End Try
@@ -473,6 +475,7 @@ Partial Public NotInheritable Class SORiskAssessment
             ' untouched.
             Dim mApp As New RiskApplication
             mApp.LoadState(e.AddinData)
+            mApp.Items.CalculateRisk()
             Try
                 Dim IO As New Addin.IO.SOSimpleIO
                 IO.WriteFile(e.HTMLPagePath, mApp.Items.ToHTMLDirect)

@@ -21,9 +21,9 @@ Public Class HostForm
         Addin.AddIn = Extension
 
         Dim FileMenu As New ToolStripMenuItem("&File")
-        FileMenu.DropDownItems.Add("&Open...", Nothing, Sub() If AskPath(New OpenFileDialog) Then OpenFile(FilePath))
-        FileMenu.DropDownItems.Add("&Save", Nothing, Sub() If FilePath <> Nothing OrElse AskPath(New SaveFileDialog) Then SaveFile(FilePath))
-        FileMenu.DropDownItems.Add("Save &As...", Nothing, Sub() If AskPath(New SaveFileDialog) Then SaveFile(FilePath))
+        FileMenu.DropDownItems.Add("&Open...", Nothing, Sub() OpenFile(AskPath(New OpenFileDialog)))
+        FileMenu.DropDownItems.Add("&Save", Nothing, Sub() SaveFile(If(FilePath, AskPath(New SaveFileDialog))))
+        FileMenu.DropDownItems.Add("Save &As...", Nothing, Sub() SaveFile(AskPath(New SaveFileDialog)))
         AddCommand(FileMenu, "Save &Image...", SOAppOptionsCommandEnum.appFileSaveImage)
         FileMenu.DropDownItems.Add("&Render HTML...", Nothing, AddressOf RenderHTMLMenu_Click)
         FileMenu.DropDownItems.Add("&Print", Nothing, Sub() Print(Arguments.SOPrintArguments.PrintMode.SOPrintImmediate))
@@ -66,11 +66,11 @@ Public Class HostForm
         Parent.DropDownItems.Add(Item)
     End Sub
 
-    Private Function AskPath(ByVal Dialog As FileDialog) As Boolean
+    ''' <summary>The file chosen in the dialog, or Nothing when it is cancelled.</summary>
+    Private Function AskPath(ByVal Dialog As FileDialog) As String
         Dialog.Filter = "QuaneDex document (*.xml)|*.xml|All files|*.*"
-        If Dialog.ShowDialog(Me) <> DialogResult.OK Then Return False
-        FilePath = Dialog.FileName
-        Return True
+        If Dialog.ShowDialog(Me) <> DialogResult.OK Then Return Nothing
+        Return Dialog.FileName
     End Function
 
     Public Function CommandEnabled(ByVal Command As SOAppOptionsCommandEnum) As Boolean
@@ -82,12 +82,19 @@ Public Class HostForm
     End Sub
 
     ''' <summary>
-    ''' Reads a document saved by SaveFile, the DataSet with its schema, into the add-in.
+    ''' Reads a document saved by SaveFile, the DataSet with its schema, into the add-in. A file
+    ''' that can't be read as one is reported, and the open document stays.
     ''' </summary>
     Public Sub OpenFile(ByVal Path As String)
+        If Path Is Nothing Then Exit Sub
         Dim Load As New Arguments.SOIOLoadArgument
         Load.AddinData = New DataSet
-        Load.AddinData.ReadXml(Path, XmlReadMode.ReadSchema)
+        Try
+            Load.AddinData.ReadXml(Path, XmlReadMode.ReadSchema)
+        Catch ex As Exception
+            MessageBox.Show(Me, Path & " is not a QuaneDex document: " & ex.Message, "Open")
+            Exit Sub
+        End Try
         Addin.RaiseDataLoadRequest(Load)
         Addin.RaiseAfterAllLoadEventsComplete()
         FilePath = Path
@@ -103,6 +110,7 @@ Public Class HostForm
     End Function
 
     Public Sub SaveFile(ByVal Path As String)
+        If Path Is Nothing Then Exit Sub
         Dim Data As DataSet = SaveData()
         If Data Is Nothing Then Exit Sub
         Data.WriteXml(Path, XmlWriteMode.WriteSchema)
@@ -164,6 +172,11 @@ Public Class HostForm
 
     Private Sub Extension_OptionCommandSupportChanged(ByVal Command As SOAppOptionsCommandEnum, ByVal Supported As Boolean) Handles Extension.OptionCommandSupportChanged
         If CommandItems.ContainsKey(Command) Then CommandItems(Command).Enabled = Supported
+    End Sub
+
+    Protected Overrides Sub OnActivated(ByVal e As EventArgs)
+        MyBase.OnActivated(e)
+        Addin.RaiseAfterAddinGotFocus()
     End Sub
 
     Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
