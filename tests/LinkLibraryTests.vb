@@ -61,6 +61,8 @@ Public Class LinkLibraryTests
         Assert.Equal("http://example.org/manual/", Cells(0)(1))
         Raise(List, "OnAfterLabelEdit", New LabelEditEventArgs(0, "Manual"))
         Assert.Equal(New String() {"Manual"}, Titles)
+        Raise(List, "OnAfterLabelEdit", New LabelEditEventArgs(0, ""))
+        Assert.Equal("Untitled", List.Items(0).Text)
     End Sub
 
     <Fact>
@@ -77,9 +79,12 @@ Public Class LinkLibraryTests
 
     <Fact>
     Public Sub CopiedLinksArePastedAndAClipboardFragmentOrUrlBecomesLinks()
+        Clipboard.Clear()
         AddLink("Docs", "http://example.org/docs/")
         SelectOnly(0)
+        Assert.False(Host.CommandEnabled(appEditPaste))
         Host.RunCommand(appEditCopy)
+        Assert.True(Host.CommandEnabled(appEditPaste))
         Dim Copied As IDataObject = Clipboard.GetDataObject
         Assert.Contains("<A HREF='http://example.org/docs/'>Docs</A>", CStr(Copied.GetData(DataFormats.Html)))
         Assert.StartsWith("Docs,memo,http://example.org/docs/,,", CStr(Copied.GetData(DataFormats.CommaSeparatedValue)))
@@ -99,6 +104,9 @@ Public Class LinkLibraryTests
         Clipboard.SetText("http://example.org/files/report.pdf")
         Host.RunCommand(appEditPaste)
         Assert.Equal("report.pdf", Titles.Last)
+        ' The pasted URL has no category, and the Modified column still sorts.
+        Assert.Equal("", Cells(List.Items.Count - 1)(2))
+        Raise(List, "OnColumnClick", New ColumnClickEventArgs(3))
     End Sub
 
     <Fact>
@@ -137,6 +145,35 @@ Public Class LinkLibraryTests
         Host.RunCommand(appEditRedo)
         Assert.Equal(New String() {"Handbook"}, Titles)
         Assert.False(Host.CommandEnabled(appEditRedo))
+    End Sub
+
+    <Fact>
+    Public Sub ARemovalAndACutAreUndoneAndRedone()
+        AddLink("One", "http://example.org/1")
+        AddLink("Two", "http://example.org/2")
+        SelectOnly(0)
+        WhenDialogOpens(Sub(f) f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick())
+        Host.RunCommand(appEditDelete)
+        SelectOnly(0)
+        Host.RunCommand(appEditCut)
+        Assert.Empty(Titles)
+        Host.RunCommand(appEditUndo)
+        Host.RunCommand(appEditUndo)
+        Assert.Equal(New String() {"Two", "One"}, Titles)
+        Host.RunCommand(appEditRedo)
+        Assert.Equal(New String() {"Two"}, Titles)
+    End Sub
+
+    <Fact>
+    Public Sub ATickMarksTheDocumentChangedAndIsExported()
+        AddLink("Docs", "http://example.org/docs/")
+        Dim Path As String = IO.Path.GetTempFileName
+        Host.SaveFile(Path)
+        List.Items(0).Checked = True
+        Assert.True(Host.Dirty)
+        AnswerFileDialog(Path & "1", 1)
+        Host.RunCommand(appFileSaveImage)
+        Assert.Contains("[ X ]", IO.File.ReadAllText(Path & "1"))
     End Sub
 
     <Fact>
@@ -181,7 +218,7 @@ Public Class LinkLibraryTests
         IO.File.WriteAllText(IO.Path.Combine(Folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > " & Opened & vbLf)
         Diagnostics.Process.Start("chmod", "+x " & IO.Path.Combine(Folder, "xdg-open")).WaitForExit()
         Environment.SetEnvironmentVariable("PATH", Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
-        AddLink("Docs", "http://example.org/docs/")
+        AddLink("Plan", "/tmp/my notes/plan.txt")
         SelectOnly(0)
         Raise(List, "OnItemActivate", EventArgs.Empty)
         Dim Waited As Integer = 0
@@ -189,7 +226,7 @@ Public Class LinkLibraryTests
             Threading.Thread.Sleep(200)
             Waited += 200
         End While
-        Assert.Equal("http://example.org/docs/", IO.File.ReadAllText(Opened).Trim)
+        Assert.Equal("/tmp/my notes/plan.txt", IO.File.ReadAllText(Opened).Trim)
         Assert.Equal(List.Items(0).Tag, Rows(Host, "Subject")(0)("LastSelectedItem"))
     End Sub
 End Class

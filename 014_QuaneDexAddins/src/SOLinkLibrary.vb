@@ -117,16 +117,25 @@ Partial Public NotInheritable Class SOLinkLibrary
     End Sub
 
     Private Sub RemoveSelectedItems(ByVal Prompt As Boolean)
-        For Each Row As ListViewItem In ListView1.SelectedItems.Cast(Of ListViewItem).ToArray
-            _App.RemoveItem(CStr(Row.Tag), Prompt)
+        ' The keys are gathered first, as each removal changes the selection.
+        Dim Keys As New ArrayList
+        For Each Row As ListViewItem In ListView1.SelectedItems
+            Keys.Add(CStr(Row.Tag))
+        Next
+        For Each Key As String In Keys
+            _App.RemoveItem(Key, Prompt)
         Next
     End Sub
 
     ' An undone add or a redone removal only marks its item; it is removed here.
     Private Sub RemoveMarkedItems()
         If Not _App.ItemsRequireRemoving Then Exit Sub
-        For Each o As SOMediaItem In _App.Items.Cast(Of SOMediaItem).Where(Function(i) i.RequiresRemoval).ToArray
-            _App.RemoveItem(o.Key, False)
+        Dim Keys As New ArrayList
+        For Each o As SOMediaItem In _App.Items
+            If o.RequiresRemoval Then Keys.Add(o.Key)
+        Next
+        For Each Key As String In Keys
+            _App.RemoveItem(Key, False)
         Next
         _App.ItemsRequireRemoving = False
     End Sub
@@ -134,7 +143,8 @@ Partial Public NotInheritable Class SOLinkLibrary
     Private Sub ShowItem(ByVal Row As ListViewItem, ByVal o As SOMediaItem)
         Row.SubItems.Clear()
         Row.Text = o.Title
-        Row.SubItems.AddRange(New String() {o.MediaLocation, o.Category, CStr(o.Modified)})
+        ' A missing value is shown as empty text, so every row has all its columns.
+        Row.SubItems.AddRange(New String() {o.MediaLocation & "", o.Category & "", CStr(o.Modified)})
         Row.Checked = o.Checked
     End Sub
 
@@ -166,8 +176,8 @@ Partial Public NotInheritable Class SOLinkLibrary
 
     Private Sub _App_OnLoadDataComplete() Handles _App.OnLoadDataComplete
         TextBox1.Text = _App.Subject
-        Dim Row As ListViewItem = ListView1.Items(If(_App.LastSelectedItem, ""))
-        If Row IsNot Nothing Then Row.Selected = True
+        If _App.LastSelectedItem = Nothing Then Exit Sub
+        If ListView1.Items.ContainsKey(_App.LastSelectedItem) Then ListView1.Items(_App.LastSelectedItem).Selected = True
     End Sub
 
     Private Sub _App_OnIsDirty() Handles _App.OnIsDirty
@@ -197,19 +207,20 @@ Partial Public NotInheritable Class SOLinkLibrary
             System.Diagnostics.Process.Start(URL)
         Catch
             Try
-                System.Diagnostics.Process.Start("xdg-open", URL)
+                System.Diagnostics.Process.Start("xdg-open", """" & URL & """")
             Catch
             End Try
         End Try
     End Sub
 
-    Private Sub _App_OnNodeTitleRequest(ByRef title As String) Handles _App.OnNodeTitleRequest
-        title = AddIn.Title
-    End Sub
-
     ' The check boxes and the order of the list are saved with the links.
     Private Sub _App_BeforeSave() Handles _App.BeforeSave
         _App.SyncToKeyList(ListView1)
+    End Sub
+
+    ' Paste follows what was just copied or cut.
+    Private Sub _App_OnClipBoardChange() Handles _App.OnClipBoardChange
+        _App.HandleFocus()
     End Sub
 
     Private Sub _App_RequestHandleFocus() Handles _App.RequestHandleFocus
@@ -233,7 +244,22 @@ Partial Public NotInheritable Class SOLinkLibrary
     Private Sub ListView1_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles ListView1.AfterLabelEdit
         ' Label is Nothing when the edit was cancelled.
         If e.Label Is Nothing Then Exit Sub
-        _App.RenameMediaItem(CStr(ListView1.Items(e.Item).Tag), e.Label)
+        Dim Key As String = CStr(ListView1.Items(e.Item).Tag)
+        _App.RenameMediaItem(Key, e.Label)
+        ' The row shows the stored title, which is never empty.
+        e.CancelEdit = True
+        ListView1.Items(e.Item).Text = _App.Items(Key).Title
+    End Sub
+
+    ' A tick changes the link and marks the document changed. A row that is loaded or shown again
+    ' already holds its link's state.
+    Private Sub ListView1_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles ListView1.ItemChecked
+        If _App.IsLoading Then Exit Sub
+        Dim o As SOMediaItem = _App.Items(CStr(e.Item.Tag))
+        If o Is Nothing Then Exit Sub
+        If o.Checked = e.Item.Checked Then Exit Sub
+        o.Checked = e.Item.Checked
+        _App.IsDirty = True
     End Sub
 
     Private Sub ListView1_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListView1.ColumnClick

@@ -316,6 +316,17 @@ Friend Class SOMediaApplication
                     RaiseEvent BeforeMediaItemRemoved(_Items(Key))
                 Catch
                 End Try
+                ' The removal is recorded as NewMediaItemAdded records an add. An item that undo
+                ' or redo marked is not, as its removal completes that step.
+                If Not IsLoading And Not _Items(Key).RequiresRemoval Then
+                    Dim u As New QuaraNor.UndoRedoUnit
+                    With u
+                        .Commandkey = "MediaItemRemoved"
+                        .OldState = _Items.Item(Key).CopyTo
+                        .NewState = _Items.Item(Key).CopyTo
+                    End With
+                    Me.UndoRedo.Add(u)
+                End If
                 Try : _Items.Remove(Key) : Catch
                 End Try
 
@@ -770,7 +781,8 @@ Friend Class SOMediaApplication
                         RemoveItem(o.Key, False, True)
                         ItemsRequireRemoving = True
                     Case QuaraNor.UndoRedoUnit.StateMode.UndoMode
-                        Add(e.GetState, False)
+                        o.CopyFrom(e.GetState)
+                        Add(o, False)
                 End Select
         End Select
         IsBusy = False
