@@ -112,7 +112,7 @@ Public Class FilePickerTests
     End Sub
 
     <Fact>
-    Public Sub SelectingAFileRaisesItsPathOnceAndACancelledBrowseRaisesNoFile()
+    Public Sub SelectingAFileRaisesItsPathOnceAndABrowsePickItsPathOrNoFile()
         Tabs.SelectedIndex = Tabs.TabPages.Cast(Of TabPage).ToList.FindIndex(Function(t) t.Text = "notes")
         Picker.List.Items(0).Selected = True
         ' Clicking the selected file again raises the list's change once more.
@@ -122,6 +122,26 @@ Public Class FilePickerTests
         WhenDialogOpens(Sub(f) Press(f, "Cancel"))
         CType(Picker.Controls.Find("btnLocateFile", True)(0), Button).PerformClick()
         Assert.Equal(1, NoneSelected)
+        AnswerFileDialog(IO.Path.Combine(Root, "docs/b.txt"), 1)
+        CType(Picker.Controls.Find("btnLocateFile", True)(0), Button).PerformClick()
+        Assert.Equal(IO.Path.Combine(Root, "docs/b.txt"), Selected.Last)
+        Assert.Equal("b.txt", Picker.Controls.Find("lblFileTitle", True)(0).Text)
+    End Sub
+
+    <Fact>
+    Public Sub APickerGivenItsFolderBeforeItIsShownLaysOutBelowTheTabHeaders()
+        Dim Other As New Form
+        Dim First As New QuaneDex.Controls.FilePicker
+        First.Dock = DockStyle.Fill
+        First.RootFolder = Root
+        Other.Controls.Add(First)
+        Other.Show()
+        Application.DoEvents()
+        Dim Headers As TabControl = CType(First.Controls.Find("TabControl1", True)(0), TabControl)
+        Dim Panel As Control = First.Controls.Find("GroupBox1", True)(0)
+        Assert.InRange(First.List.Top, Headers.Top + Headers.DisplayRectangle.Top, Headers.Bottom)
+        Assert.InRange(Panel.Top, Headers.Top + Headers.DisplayRectangle.Top, Headers.Bottom)
+        Other.Close()
     End Sub
 
     <Fact>
@@ -191,6 +211,8 @@ Public Class ProxySettingsTests
         Assert.Same(Settings, Edit(Settings, Sub(f) CType(Field(f, "Button2"), Button).PerformClick()))
         Assert.Equal("proxy.example", Settings.WebProxy.Address.Host)
         Dim Result = Edit(Given, Sub(f)
+                                     Field(f, "SettingPort").Text = ""
+                                     Assert.False(Field(f, "Button1").Enabled)
                                      Field(f, "SettingPort").Text = "eighty"
                                      CType(Field(f, "Button1"), Button).PerformClick()
                                  End Sub)

@@ -114,7 +114,7 @@ Friend Class frmProxySettings
 	End Sub
 
 	Private Sub ValidateProxy()
-		Me.Button1.Enabled = Not (Me.SettingAddress.Text Is Nothing) And Not (Me.SettingPort.Text Is Nothing)
+		Me.Button1.Enabled = Not (Me.SettingAddress.Text = "") And Not (Me.SettingPort.Text = "")
 	End Sub
 
 	Private Sub SettingPort_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SettingPort.TextChanged

@@ -561,7 +561,8 @@ Public Class FilePicker
     End Sub
 
 
-    Private Sub TabControl1_SizeChanged(ByVal z As Object, ByVal e As System.EventArgs) Handles TabControl1.SizeChanged
+    ' Layout comes again once the tab control has placed its pages, whose Top is 0 before that.
+    Private Sub TabControl1_SizeChanged(ByVal z As Object, ByVal e As System.EventArgs) Handles TabControl1.SizeChanged, TabControl1.Layout
         ResizeControls()
     End Sub
 
@@ -570,8 +571,12 @@ Public Class FilePicker
 
         Me.FilePicture.Width = 32
         Me.FilePicture.Height = 32
-        Me.FilePicture.Image = RALMETECIcon.ExtractIconByType( _
-            FilePath, RALMETEC.Graphics.BraleNex.SHGFIIconSize.IconSize_Large).ToBitmap
+        ' The type's icon comes from the shell. Where it can't be had, the picture stays empty.
+        Try
+            Me.FilePicture.Image = RALMETECIcon.ExtractIconByType( _
+                FilePath, RALMETEC.Graphics.BraleNex.SHGFIIconSize.IconSize_Large).ToBitmap
+        Catch
+        End Try
         Me.lblFilePath.Text = FilePath
         Try
             Me.lblFileTitle.Text = FilePath.Substring(FilePath.LastIndexOf("\") + FilePath.LastIndexOf("/") + 2)

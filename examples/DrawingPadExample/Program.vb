@@ -1,4 +1,4 @@
-' Draw with the left mouse button; Save writes drawing.png beside the program, Clear empties the pad.
+' Draw with the left mouse button; Save writes drawing.png to the current folder, Clear empties the pad.
 Module Program
     Sub Main()
         Dim Pad As New RALMETEC.Controls.Drawing.DrawingPad.DrawingPad
