@@ -1,6 +1,6 @@
-' Stand-in for the QuaneDex host window: loads one workspace add-in, raises its start, load and
-' save events, offers the host commands that the add-in enables, and shows its title, status,
-' progress and dirty state.
+' Stand-in for the QuaneDex host window: loads one workspace add-in, raises its start, load,
+' save and got-focus events, offers the host commands that the add-in enables, and shows its
+' title, status, progress and dirty state.
 Public Class HostForm
     Inherits Form
 
