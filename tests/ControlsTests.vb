@@ -131,15 +131,15 @@ Public Class FilePickerTests
     <Fact>
     Public Sub APickerGivenItsFolderBeforeItIsShownLaysOutBelowTheTabHeaders()
         Dim Other As New Form
-        Dim First As New QuaneDex.Controls.FilePicker
-        First.Dock = DockStyle.Fill
-        First.RootFolder = Root
-        Other.Controls.Add(First)
+        Dim Early As New QuaneDex.Controls.FilePicker
+        Early.Dock = DockStyle.Fill
+        Early.RootFolder = Root
+        Other.Controls.Add(Early)
         Other.Show()
         Application.DoEvents()
-        Dim Headers As TabControl = CType(First.Controls.Find("TabControl1", True)(0), TabControl)
-        Dim Panel As Control = First.Controls.Find("GroupBox1", True)(0)
-        Assert.InRange(First.List.Top, Headers.Top + Headers.DisplayRectangle.Top, Headers.Bottom)
+        Dim Headers As TabControl = CType(Early.Controls.Find("TabControl1", True)(0), TabControl)
+        Dim Panel As Control = Early.Controls.Find("GroupBox1", True)(0)
+        Assert.InRange(Early.List.Top, Headers.Top + Headers.DisplayRectangle.Top, Headers.Bottom)
         Assert.InRange(Panel.Top, Headers.Top + Headers.DisplayRectangle.Top, Headers.Bottom)
         Other.Close()
     End Sub

@@ -152,7 +152,7 @@ Public Class LinkLibraryTests
         AddLink("One", "http://example.org/1")
         AddLink("Two", "http://example.org/2")
         SelectOnly(0)
-        WhenDialogOpens(Sub(f) f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick())
+        WhenDialogOpens(Sub(f) Press(f, "OK"))
         Host.RunCommand(appEditDelete)
         SelectOnly(0)
         Host.RunCommand(appEditCut)

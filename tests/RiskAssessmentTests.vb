@@ -133,7 +133,7 @@ Public Class RiskAssessmentTests
         Edit.DropDownItems(4).PerformClick()
         Assert.Equal(5, Titles("RiskGroup").Length)
         Assert.False(Other.CommandEnabled(appEditPaste))
-        ' Xvfb has no window manager to activate windows, so the activation is raised as one would.
+        ' Xvfb has no window manager to activate windows, so the test raises the activation as one would.
         Raise(Other, "OnActivated", EventArgs.Empty)
         Assert.True(Other.CommandEnabled(appEditPaste))
         Other.Close()

@@ -256,8 +256,7 @@ Partial Public NotInheritable Class SOLinkLibrary
     Private Sub ListView1_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles ListView1.ItemChecked
         If _App.IsLoading Then Exit Sub
         Dim o As SOMediaItem = _App.Items(CStr(e.Item.Tag))
-        If o Is Nothing Then Exit Sub
-        If o.Checked = e.Item.Checked Then Exit Sub
+        If o Is Nothing OrElse o.Checked = e.Item.Checked Then Exit Sub
         o.Checked = e.Item.Checked
         _App.IsDirty = True
     End Sub
