@@ -1,4 +1,4 @@
-' RALMETEC.Graphics and QuaneDex.Manager's image list.
+' RALMETEC.Graphics, QuaneDex.Manager's image list and the spell checker's interop interface.
 Public Class GraphicsTests
     Private Folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath, IO.Path.GetRandomFileName)).FullName
 
@@ -51,6 +51,8 @@ Public Class GraphicsTests
         Dim Narrow As Single = Measure.MeasureDisplayStringWidth(g, "ii", SystemFonts.DefaultFont).Width
         Dim Wide As Single = Measure.MeasureDisplayStringWidth(g, "WWWW", SystemFonts.DefaultFont).Width
         Assert.True(Wide > Narrow AndAlso Narrow > 0, Narrow & " " & Wide)
+        Dim Bounds As RectangleF = Measure.GetOutBoundaries("Hi", SystemFonts.DefaultFont, New RectangleF(0, 0, 600, 300))
+        Assert.True(Bounds.Width > 0 AndAlso Bounds.Width < 100 AndAlso Bounds.Height < 100, Bounds.ToString)
         Dim Icons As New RALMETEC.Graphics.BraleNex
         Assert.Equal(New Size(32, 32), Icons.ExtractIcon(SystemIcons.Information, RALMETEC.Graphics.BraleNex.enumIconSize.IconSize_32).Size)
         Dim IconFile As String = IO.Path.Combine(Folder, "app.ICO")
@@ -74,6 +76,7 @@ Public Class ImageListTests
         Assert.Equal(2, List.GetIndex("blue"))
         Assert.Equal("info", List.GetKey(1))
         Assert.NotNull(List.GetImage("Info"))
+        Assert.Null(List.GetImage("plum"))
         Assert.NotNull(List.GetImage(2))
         List.Remove("red")
         Assert.False(List.Exist("Red"))
@@ -81,5 +84,21 @@ Public Class ImageListTests
         Assert.Equal(1, List.GetIndex("Blue"))
         List.Clear()
         Assert.False(List.Exist("Blue"))
+    End Sub
+End Class
+
+Public Class InteropTests
+    <Fact>
+    Public Sub TheSpellCheckersInterfaceListsItsMembersInDispIdOrder()
+        Dim Spell As Type = GetType(VSSPELL8Lib.IVSSpell)
+        Dim Ids As New List(Of Integer)
+        For Each Method As Reflection.MethodInfo In Spell.GetMethods().OrderBy(Function(m) m.MetadataToken)
+            Dim Member As Reflection.MemberInfo = Method
+            For Each Prop As Reflection.PropertyInfo In Spell.GetProperties()
+                If Prop.GetAccessors().Contains(Method) Then Member = Prop
+            Next
+            Ids.Add(Member.GetCustomAttributes(GetType(Runtime.InteropServices.DispIdAttribute), False).Cast(Of Runtime.InteropServices.DispIdAttribute)().Single().Value)
+        Next
+        Assert.Equal(Ids.OrderBy(Function(i) i), Ids)
     End Sub
 End Class

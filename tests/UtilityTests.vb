@@ -74,6 +74,8 @@ Public Class FileOperationsTests
         Next
         Assert.Equal(New String() {"data.xml.bk01", "data.xml.bk02", "data.xml.bk03"}, IO.Directory.GetFiles(Root, "data.xml.bk*").Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
         Assert.Equal("v4", IO.File.ReadAllText(Source & ".bk03"))
+        Files.BackupFile(Source, 2)
+        Assert.Equal(2, IO.Directory.GetFiles(Root, "data.xml.bk*").Length)
         IO.Directory.CreateDirectory(PathOf("old"))
         Files.BackupFile(Source, PathOf("old"))
         Files.BackupFile(Source, PathOf("old"))
@@ -139,6 +141,7 @@ Public Class DateOperationsTests
         Assert.Equal(#12/16/2026 11:59:00 PM#, Dates.GetStartEndDateBasedOnViewStyle(Pivot, RALMETEC.Utility.DateOperations.DateRangeScopeEnum.iDay, False))
         Assert.Equal(#12/14/2026 12:01:00 AM#, Dates.GetStartEndDateBasedOnViewStyle(Pivot, RALMETEC.Utility.DateOperations.DateRangeScopeEnum.iWeek, True))
         Assert.Equal(#12/20/2026 11:59:00 PM#, Dates.GetStartEndDateBasedOnViewStyle(Pivot, RALMETEC.Utility.DateOperations.DateRangeScopeEnum.iWeek, False))
+        Assert.Equal(#3/3/2025 12:01:00 AM#, Dates.GetFirstLastDayofTheWeek(#3/9/2025#, True))
         Assert.Equal(#12/1/2026 12:01:00 AM#, Dates.GetStartEndDateBasedOnViewStyle(Pivot, RALMETEC.Utility.DateOperations.DateRangeScopeEnum.iMonth, True))
         Assert.Equal(#12/31/2026 11:59:00 PM#, Dates.GetStartEndDateBasedOnViewStyle(Pivot, RALMETEC.Utility.DateOperations.DateRangeScopeEnum.iMonth, False))
         Assert.Equal(#1/1/2026 12:01:00 AM#, Dates.GetStartEndDateBasedOnViewStyle(Pivot, RALMETEC.Utility.DateOperations.DateRangeScopeEnum.iYear, True))
@@ -168,7 +171,7 @@ Public Class HTMLOperationsTests
         Dim Page As String = Html.WrapHTMLPartWithHTMLTags("<p>Hi</p>")
         Assert.StartsWith("<HTML>", Page)
         Assert.Equal("<p>Hi</p> ", Html.InnerHTMLBody(Page))
-        Assert.Equal("x [b]y[/b]", Html.ReplaceHTMLTags("x <b>y</b>", "b", "[b]").Replace("[b]y[b]", "[b]y[/b]").Replace("y[b]", "y[/b]"))
+        Assert.Equal("x [b]y[b]", Html.ReplaceHTMLTags("x <b>y</b>", "b", "[b]"))
         Assert.Equal("x y", Html.RemoveHTMLTags("x <b>y</b>", "<b>"))
         Assert.Equal("Hi", Html.RemoveAllHTMLTags("<p class='a'>Hi</p>"))
     End Sub

@@ -74,8 +74,9 @@ Public Class WebControlOperationsTests
         Table.Columns.Add("Name")
         Table.Rows.Add("Ann")
         Dim Grid As String = Web.TableToHTMLGrid(Table)
-        Assert.Contains("<td>Name</td>", Grid)
+        Assert.DoesNotContain("<td>Name</td>", Grid)
         Assert.Contains("<td>Ann</td>", Grid)
+        Assert.Contains("<td>Name</td>", Web.TableToHTMLGrid(Table, True))
         Assert.StartsWith("<table", Web.TableToHTMLDataList(Table))
         Assert.Equal("<b>card</b>", Web.AbstractToHTML(New Card))
         Dim Writer As Web.UI.HtmlTextWriter = Web.CreateNewHtmlTextWriter

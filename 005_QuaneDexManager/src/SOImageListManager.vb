@@ -160,6 +160,7 @@ Public Class SOImageListManager
 
     Public Function GetIndex(ByVal ImageName As String) As Integer
         Try
+            If Not Exist(ImageName) Then Return -1
             Return CInt(_InnerCol.Item(ImageName.ToLower))
         Catch
             Return -1

@@ -146,12 +146,12 @@ Public Class DateOperations
 
     End Function
     ''' <summary>
-    ''' The week runs Monday to Sunday. For example, a Wednesday (Weekday 4) steps back 2 days to
-    ''' Monday, and the end is that Monday plus one week less a day.
+    ''' The week runs Monday to Sunday. For example, a Wednesday (Weekday 3, counted from Monday)
+    ''' steps back 2 days to Monday, and the end is that Monday plus one week less a day.
     ''' </summary>
     Public Function GetFirstLastDayofTheWeek(ByVal sPivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
         Dim iDay As Integer
-        iDay = Weekday(sPivotDate, FirstDayOfWeek.Sunday) - 2
+        iDay = Weekday(sPivotDate, FirstDayOfWeek.Monday) - 1
         sPivotDate = DateAdd("d", -iDay, sPivotDate)
         If ReturnFirstHourMinute = True Then
 

@@ -244,7 +244,7 @@ Public Class FileOperations
             'this is very important!!
             If BackupFiles.Length > BackFileCount Then
 
-                For i = 0 To BackFileCount
+                For i = 0 To BackupFiles.Length - BackFileCount
                     Try
                         DeleteFile(BackupFiles(i))
                     Catch

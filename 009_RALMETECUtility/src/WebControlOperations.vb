@@ -77,6 +77,7 @@ ByVal hiddenFieldInitialValue As String)
             oTempControl = SampleControl
         End If
 
+        oTempControl.ShowHeader = ShowHeader
         oTempControl.DataSource = oTable
         oTempControl.DataBind()
 
