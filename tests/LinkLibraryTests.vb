@@ -200,13 +200,16 @@ Public Class LinkLibraryTests
     <Fact>
     Public Sub TheSaveImageCommandExportsHtmlCsvAndText()
         AddLink("Docs", "http://example.org/docs/", "Reference")
+        AddLink("Tips, ""new"" <b>", "http://example.org/?a=1&b=2")
         Dim Path As String = IO.Path.GetTempFileName
         For Each Format As Integer In New Integer() {1, 2, 3}
             AnswerFileDialog(Path & Format, Format)
             Host.RunCommand(appFileSaveImage)
         Next
         Assert.Contains("<A HREF='http://example.org/docs/'>Docs</A>", IO.File.ReadAllText(Path & "1"))
+        Assert.Contains("<A HREF='http://example.org/?a=1&amp;b=2'>Tips, &quot;new&quot; &lt;b&gt;</A>", IO.File.ReadAllText(Path & "1"))
         Assert.StartsWith("Docs,memo,http://example.org/docs/,Reference,", IO.File.ReadAllText(Path & "2"))
+        Assert.Contains(vbCrLf & """Tips, """"new"""" <b>"",memo,http://example.org/?a=1&b=2,,", IO.File.ReadAllText(Path & "2"))
         Assert.StartsWith("Docs" & vbCrLf & "memo" & vbCrLf & "http://example.org/docs/" & vbCrLf & "Reference", IO.File.ReadAllText(Path & "3"))
     End Sub
 

@@ -222,8 +222,8 @@ Public Class SOMediaItems : Implements IEnumerable
          "  "
 
         ToHTMLDisplay = ToHTMLDisplay + " <TR>"
-        ToHTMLDisplay = ToHTMLDisplay + " <TD NOWRAP COLSPAN='6'><B><FONT FACE='Arial' SIZE='2'>" & Me.Parent.Subject & "</FONT></B></TD>"
-        ToHTMLDisplay = ToHTMLDisplay + " <TR>"
+        ToHTMLDisplay = ToHTMLDisplay + " <TD NOWRAP COLSPAN='6'><B><FONT FACE='Arial' SIZE='2'>" & Web.HttpUtility.HtmlEncode(Me.Parent.Subject) & "</FONT></B></TD>"
+        ToHTMLDisplay = ToHTMLDisplay + " </TR>"
 
         For Each o As SOMediaItem In Me
             ' Row numbers start at 1 in enumeration order.
@@ -235,9 +235,9 @@ Public Class SOMediaItems : Implements IEnumerable
             Else
                 ToHTMLDisplay = ToHTMLDisplay + " <TD NOWRAP valign='top'><FONT FACE='Arial' SIZE='2'>[ _ ]</FONT></TD>"
             End If
-            ToHTMLDisplay = ToHTMLDisplay + " <TD valign='top'><FONT FACE='Arial' SIZE='2'><A HREF='" & o.MediaLocation & "'>" & o.GetShortnedTitle & "</A></FONT></TD>"
-            ToHTMLDisplay = ToHTMLDisplay + "  <TD valign='top'><FONT FACE='Arial' SIZE='2'  >" & o.Memo & "</FONT></TD>"
-            ToHTMLDisplay = ToHTMLDisplay + "  <TD valign='top'><FONT FACE='Arial' SIZE='2' NOWRAP>" & o.Category & "</FONT></TD>"
+            ToHTMLDisplay = ToHTMLDisplay + " <TD valign='top'><FONT FACE='Arial' SIZE='2'><A HREF='" & Web.HttpUtility.HtmlEncode(o.MediaLocation) & "'>" & Web.HttpUtility.HtmlEncode(o.GetShortnedTitle) & "</A></FONT></TD>"
+            ToHTMLDisplay = ToHTMLDisplay + "  <TD valign='top'><FONT FACE='Arial' SIZE='2'  >" & Web.HttpUtility.HtmlEncode(o.Memo) & "</FONT></TD>"
+            ToHTMLDisplay = ToHTMLDisplay + "  <TD valign='top'><FONT FACE='Arial' SIZE='2' NOWRAP>" & Web.HttpUtility.HtmlEncode(o.Category) & "</FONT></TD>"
             ToHTMLDisplay = ToHTMLDisplay + "  <TD valign='top'><FONT FACE='Arial' SIZE='2' NOWRAP>" & o.Modified & "</FONT></TD>"
             ToHTMLDisplay = ToHTMLDisplay + " </TR>"
         Next
@@ -407,11 +407,11 @@ Friend Class SOMediaItem
         With Me
             .Key = o.Key
             .Title = o.Title
-            .ItemType = o.ItemType
             .Modified = o.Modified
             ' The MediaLocation setter recomputes ItemType and DocumentTypeName.
-            ' DocumentTypeName is copied after it so the source's text is kept.
+            ' Both are copied after it so the source's values are kept.
             .MediaLocation = o.MediaLocation
+            .ItemType = o.ItemType
             .DocumentTypeName = o.DocumentTypeName
             .Memo = o.Memo
             .Checked = o.Checked
@@ -521,7 +521,13 @@ Friend Class SOMediaItem
 
     Friend Function ToCSV() As String
         ' Field order is Title, Memo, location, Category, Modified.
-        ToCSV = _Title & "," & Memo & "," & _MediaLocation & "," & Category & "," & CType(Modified, String)
+        ToCSV = CSVField(_Title) & "," & CSVField(Memo) & "," & CSVField(_MediaLocation) & "," & CSVField(Category) & "," & CSVField(CType(Modified, String))
+    End Function
+
+    Private Function CSVField(ByVal Value As String) As String
+        ' A field holding a comma, a quote or a line break is quoted, with its quotes doubled.
+        If Value Is Nothing OrElse Value.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return Value
+        Return """" & Value.Replace("""", """""") & """"
     End Function
 
 End Class

@@ -676,7 +676,7 @@ Friend Class SOMediaApplication
         Dim u As New QuaraNor.UndoRedoUnit
         With u
             .Commandkey = "MediaItemChange"
-            .OldState = oNew.ToText
+            .OldState = oOld.ToText
             .NewState = oNew.ToText
         End With
 
@@ -855,6 +855,7 @@ Friend Class SOMediaApplication
                 Clipboard.SetDataObject(d, True)
             End If
             FireClipBoardChange()
+            Return True
         Catch
         End Try
     End Function
