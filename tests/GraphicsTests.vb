@@ -35,12 +35,18 @@ Public Class GraphicsTests
             Assert.Equal(Color.Lime.ToArgb, Result.GetPixel(30, 70).ToArgb)
             For Each Format As RALMETEC.Graphics.GraphicsOperations.EnumImageTypes In [Enum].GetValues(GetType(RALMETEC.Graphics.GraphicsOperations.EnumImageTypes))
                 Ops.Save(IO.Path.Combine(Folder, "out.xyz"), Format)
-                Assert.True(Ops.IsSupportedType(Ops.LastSavedFile))
-                ' libgdiplus has no metafile encoder, so only that format writes no file here.
-                If Format <> RALMETEC.Graphics.GraphicsOperations.EnumImageTypes.EnumImageTypes_METAFILE Then Assert.True(IO.File.Exists(Ops.LastSavedFile), Ops.LastSavedFile)
+                Assert.True(Ops.IsSupportedType(Ops.LastSavedFile) AndAlso IO.File.Exists(Ops.LastSavedFile), Ops.LastSavedFile)
             Next
             Assert.Equal(IO.Path.Combine(Folder, "out.Bmp"), Ops.LastSavedFile)
             Assert.False(Ops.IsSupportedType("notes.txt"))
+            Dim NoExtension As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "my.dir")).FullName, "out")
+            Ops.Save(NoExtension, RALMETEC.Graphics.GraphicsOperations.EnumImageTypes.EnumImageTypes_PNG)
+            Assert.True(IO.File.Exists(NoExtension & ".Png"))
+            Ops.Save(IO.Path.Combine(Folder, "missing", "out.png"), RALMETEC.Graphics.GraphicsOperations.EnumImageTypes.EnumImageTypes_PNG)
+            Assert.Null(Ops.LastSavedFile)
+            Dim Source As Image = Ops.SourceImg
+            Ops.Dispose()
+            Assert.Throws(Of ArgumentException)(Function() Source.Width)
         End Using
     End Sub
 

@@ -157,7 +157,7 @@ Public Class BraleNex
                                iSize, _
                                uFlags)
 
-        Return (HandleToIcon(sfInfo.hIcon.ToInt32))
+        Return (HandleToIcon(sfInfo.hIcon.ToInt32, IIf(IconSize = SHGFIIconSize.IconSize_Small, enumIconSize.IconSize_16, enumIconSize.IconSize_32)))
 
     End Function
 
@@ -198,7 +198,9 @@ Public Class BraleNex
 
         ' Icon files are opened directly and resized rather than read through ExtractIconEx.
         If IsIconFile(FilePath) Then
-            Return (ExtractIcon(New Icon(FilePath), IconSize))
+            Using FileIcon As New Icon(FilePath)
+                Return (ExtractIcon(FileIcon, IconSize))
+            End Using
         Else
 
             Return (ExtractIcon(FilePath, IconSize, 0))
@@ -228,14 +230,15 @@ Public Class BraleNex
             ' Only one icon is extracted: the large and small handles at IconIndex.
             ExtractIconEx(FilePath, IconIndex, lrgIcon(IconIndex), smlIcon(IconIndex), 1)
 
-            ' Only the 16 and 32 sizes match a case here. IconSize_48 falls through and returns
-            ' Nothing.
+            ' The 48 size is made from the large icon. The handle that is not used is destroyed.
             Select Case IconSize
                 Case enumIconSize.IconSize_16
-                    Return (HandleToIcon(smlIcon(IconIndex)))
+                    DestroyIcon(lrgIcon(IconIndex))
+                    Return (HandleToIcon(smlIcon(IconIndex), IconSize))
 
-                Case enumIconSize.IconSize_32
-                    Return (HandleToIcon(lrgIcon(IconIndex)))
+                Case enumIconSize.IconSize_32, enumIconSize.IconSize_48
+                    DestroyIcon(smlIcon(IconIndex))
+                    Return (HandleToIcon(lrgIcon(IconIndex), IconSize))
 
             End Select
 
@@ -270,15 +273,15 @@ Public Class BraleNex
 
 #Region " Private members "
 
-    Private Function HandleToIcon(ByVal handle As Integer) As Icon
+    Private Function HandleToIcon(ByVal handle As Integer, ByVal IconSize As enumIconSize) As Icon
 
         Try
 
             Dim IconBmp As Icon
 
-            ' The Icon is built before DestroyIcon runs on the handle it came from. It is always
-            ' requested at 16 by 16, whatever size the handle held. Any exception returns Nothing.
-            IconBmp = ExtractIcon(Icon.FromHandle(New IntPtr(handle)))
+            ' The Icon is built at the requested size before DestroyIcon runs on the handle it came
+            ' from. Any exception returns Nothing.
+            IconBmp = ExtractIcon(Icon.FromHandle(New IntPtr(handle)), IconSize)
             DestroyIcon(handle)
             Return IconBmp
 

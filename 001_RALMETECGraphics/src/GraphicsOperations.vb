@@ -92,6 +92,7 @@ Public Class GraphicsOperations
 
         ' Text wraps inside BoundingRectangle and is clipped at its edges.
         g.DrawString(Text, oFont, Brush, BoundingRectangle)
+        g.Dispose()
 
         Return BaseImage
 
@@ -194,7 +195,8 @@ Public Class GraphicsOperations
     Public Sub DisposeAllImages()
         On Error Resume Next
 
-        ' The flag is never set back to False, so the body runs at most once per instance.
+        ' The flag is set back to False when a source image is loaded, so each loaded image is
+        ' disposed once.
         If _ImagesDisposed Then Exit Sub
         _ImagesDisposed = True
         _SourceIsLoaded = False
@@ -260,6 +262,7 @@ Public Class GraphicsOperations
             ' Image.FromFile keeps the file locked until the image is disposed, so that path
             ' cannot be overwritten while it is loaded.
             _SourceImg = System.Drawing.Image.FromFile(SourcePath)
+            _ImagesDisposed = False
 
             ResetTargetImageToSourceImage()
 
@@ -333,12 +336,10 @@ Public Class GraphicsOperations
 
         End Select
 
-        ' Keeps everything up to and including the last dot, so "pic.jpeg" with PNG becomes
-        ' "pic.Png". With no dot only the extension remains; an undefined format leaves a trailing
-        ' dot, which IsSupportedType rejects.
-        Dim NewStr As String = OriginalFileName.Substring(0, OriginalFileName.LastIndexOf(".") + 1)
-        NewStr += NewExt
-        Return NewStr
+        ' Replaces or adds the file name's extension, so "pic.jpeg" with PNG becomes "pic.Png" and
+        ' "pic" becomes "pic.Png". An undefined format leaves no extension, which IsSupportedType
+        ' rejects.
+        Return Path.ChangeExtension(OriginalFileName, NewExt)
 
     End Function
 #End Region
@@ -374,8 +375,8 @@ Public Class GraphicsOperations
 
 #Region "Save"
     Public Sub Save(ByVal TargetFilePath As String, ByVal ImageFormat As EnumImageTypes, Optional ByVal OverWriteIfExist As Boolean = True)
-        ' Errors are skipped, so a failed delete or save raises nothing and LastSavedFile is still
-        ' set to the path.
+        ' Errors are skipped, so a failed delete or save raises nothing; LastSavedFile is then
+        ' Nothing.
         On Error Resume Next
         TargetFilePath = CorrectSaveFilename(TargetFilePath, ImageFormat)
 
@@ -393,7 +394,7 @@ Public Class GraphicsOperations
                 Case Else
                     _TargetImg.Save(TargetFilePath, GetFormatObjectBasedOnImageType(ImageFormat))
             End Select
-            _LastSavedFile = TargetFilePath
+            If Err.Number = 0 Then _LastSavedFile = TargetFilePath Else _LastSavedFile = Nothing
         Else
             _LastSavedFile = Nothing
         End If

@@ -9,12 +9,13 @@ Public Class TextGraphics
 
 
     Public Function GetOutBoundaries(ByVal iText As String, ByVal oFont As System.Drawing.Font, ByVal BoundingRectangle As RectangleF) As RectangleF
-        Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(New Bitmap(1000, 1000, Imaging.PixelFormat.Format24bppRgb))
-        Dim string_format As StringFormat = StringFormat.GenericDefault
-        string_format.SetMeasurableCharacterRanges(New CharacterRange() {New CharacterRange(0, iText.Length)})
-        Dim ms() As Region = g.MeasureCharacterRanges(iText, oFont, BoundingRectangle, string_format)
+        Using b As New Bitmap(1000, 1000, Imaging.PixelFormat.Format24bppRgb), g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(b)
+            Dim string_format As StringFormat = StringFormat.GenericDefault
+            string_format.SetMeasurableCharacterRanges(New CharacterRange() {New CharacterRange(0, iText.Length)})
+            Dim ms() As Region = g.MeasureCharacterRanges(iText, oFont, BoundingRectangle, string_format)
 
-        Return ms(0).GetBounds(g)
+            Return ms(0).GetBounds(g)
+        End Using
     End Function
 
     ' Measure a string.
