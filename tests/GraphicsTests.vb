@@ -1,4 +1,4 @@
-' RALMETEC.Graphics, QuaneDex.Manager's image list and the spell checker's interop interface.
+' RALMETEC.Graphics, QuaneDex.Manager's image list, and the spell checker's and browser's interop parts.
 Public Class GraphicsTests
     Private Folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath, IO.Path.GetRandomFileName)).FullName
 
@@ -95,16 +95,28 @@ End Class
 
 Public Class InteropTests
     <Fact>
-    Public Sub TheSpellCheckersInterfaceListsItsMembersInDispIdOrder()
-        Dim Spell As Type = GetType(VSSPELL8Lib.IVSSpell)
-        Dim Ids As New List(Of Integer)
-        For Each Method As Reflection.MethodInfo In Spell.GetMethods().OrderBy(Function(m) m.MetadataToken)
-            Dim Member As Reflection.MemberInfo = Method
-            For Each Prop As Reflection.PropertyInfo In Spell.GetProperties()
-                If Prop.GetAccessors().Contains(Method) Then Member = Prop
+    Public Sub TheSpellCheckerAndBrowserInterfacesListTheirMembersInDispIdOrder()
+        For Each Dual As Type In New Type() {GetType(VSSPELL8Lib.IVSSpell), GetType(ObdeRio._FenneVoBrowser)}
+            Dim Ids As New List(Of Integer)
+            For Each Method As Reflection.MethodInfo In Dual.GetMethods().OrderBy(Function(m) m.MetadataToken)
+                Dim Member As Reflection.MemberInfo = Method
+                For Each Prop As Reflection.PropertyInfo In Dual.GetProperties()
+                    If Prop.GetAccessors().Contains(Method) Then Member = Prop
+                Next
+                Ids.Add(Member.GetCustomAttributes(GetType(Runtime.InteropServices.DispIdAttribute), False).Cast(Of Runtime.InteropServices.DispIdAttribute)().Single().Value)
             Next
-            Ids.Add(Member.GetCustomAttributes(GetType(Runtime.InteropServices.DispIdAttribute), False).Cast(Of Runtime.InteropServices.DispIdAttribute)().Single().Value)
+            Assert.Equal(Ids.OrderBy(Function(i) i), Ids)
         Next
-        Assert.Equal(Ids.OrderBy(Function(i) i), Ids)
+    End Sub
+
+    <Fact>
+    Public Sub TheBrowserEventProvidersIgnoreRemovingAHandlerThatWasNeverAdded()
+        For Each Name As String In New String() {"__FenneVoControl", "__FenneVoBrowser", "__SODocuments"}
+            Dim Provider As Type = GetType(ObdeRio._FenneVoBrowser).Assembly.GetType("ObdeRio." & Name & "_EventProvider")
+            Dim Events As Object = Activator.CreateInstance(Provider, New Object() {Nothing})
+            For Each Remove As Reflection.MethodInfo In Provider.GetMethods().Where(Function(m) m.Name.StartsWith("remove_"))
+                Remove.Invoke(Events, New Object() {Nothing})
+            Next
+        Next
     End Sub
 End Class

@@ -86,7 +86,7 @@ namespace ObdeRio
 			{
 				// len is the count before removal. The loop stops right after RemoveAt, so the
 				// shifted indices are never read against this stale bound.
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -157,7 +157,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -215,7 +215,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -273,7 +273,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -331,7 +331,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -387,7 +387,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -445,7 +445,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -502,7 +502,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -559,7 +559,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -615,7 +615,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -671,7 +671,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -727,7 +727,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -783,7 +783,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -839,7 +839,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -895,7 +895,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -951,7 +951,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1007,7 +1007,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1063,7 +1063,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1119,7 +1119,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1175,7 +1175,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1231,7 +1231,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1287,7 +1287,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1343,7 +1343,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1399,7 +1399,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1455,7 +1455,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1511,7 +1511,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1567,7 +1567,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1623,7 +1623,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1679,7 +1679,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1735,7 +1735,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1791,7 +1791,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1847,7 +1847,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1903,7 +1903,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -1959,7 +1959,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2015,7 +2015,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2071,7 +2071,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2127,7 +2127,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2183,7 +2183,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2241,7 +2241,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2297,7 +2297,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2353,7 +2353,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2409,7 +2409,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2465,7 +2465,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2521,7 +2521,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2577,7 +2577,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -2634,7 +2634,7 @@ namespace ObdeRio
 			System.Threading.Monitor.Enter(this);
 			try
 			{
-				int len = this.m_aEventSinkHelpers.Count;
+				int len = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
 				for (int i = 0; i < len; i++)
 				{
 					__FenneVoControl_SinkHelper helper = (__FenneVoControl_SinkHelper) this.m_aEventSinkHelpers[i];

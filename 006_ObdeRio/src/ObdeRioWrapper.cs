@@ -197,7 +197,7 @@ namespace ObdeRio
                 {
                     // count is read before RemoveAt, so count <= 1 below means the list has just
                     // become empty.
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -256,7 +256,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -301,7 +301,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -346,7 +346,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -391,7 +391,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -436,7 +436,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -481,7 +481,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -526,7 +526,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -571,7 +571,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -616,7 +616,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
@@ -661,7 +661,7 @@ namespace ObdeRio
             {
                 lock (this)
                 {
-                    Int32 count = m_aEventSinkHelpers.Count;
+                    Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                     for(Int32 i = 0; i < count; i = (i + 1))
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];

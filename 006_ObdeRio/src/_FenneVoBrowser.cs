@@ -7,34 +7,25 @@ namespace ObdeRio
     using System.Security;
 
     /// <summary>
-    /// No InterfaceType is given, so the interface is dual by default. Its DispIds must match
-    /// FenneVoBrowserClass.
+    /// No InterfaceType is given, so the interface is dual by default, and its members are declared
+    /// in DispId order, which is their vtable order. Its DispIds must match FenneVoBrowserClass.
     /// </summary>
     [ComImport, TypeLibType((short) 0x10d0), Guid("47200ABD-A651-4DEC-95DE-372E4AA4A6C9")]
     public interface _FenneVoBrowser
     {
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020004)]
-        void BackBrowser();
-        [DispId(0x60020002), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        void CloseDocument();
-        /// <summary>
-        /// cmdID and cmdexecopt use the standard SHDocVw OLECMDID and OLECMDEXECOPT enumerations.
-        /// </summary>
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x6002000b)]
-        void ExecWB([In] OLECMDID cmdID, [In] OLECMDEXECOPT cmdexecopt);
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020003)]
-        void ForwardBrowser();
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020005)]
-        void HomeBrowser();
-        [DispId(0x6002000a), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-        bool IsBusy();
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020009)]
-        void NavigateBlank();
         /// <summary>
         /// URL is marshaled as a BSTR.
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020001)]
         void Navigate([MarshalAs(UnmanagedType.BStr), In] string URL);
+        [DispId(0x60020002), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        void CloseDocument();
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020003)]
+        void ForwardBrowser();
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020004)]
+        void BackBrowser();
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020005)]
+        void HomeBrowser();
         [DispId(0x60020006), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void RefreshBrowser();
         [DispId(0x60020007), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
@@ -44,5 +35,14 @@ namespace ObdeRio
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020008)]
         void WriteIn([MarshalAs(UnmanagedType.BStr), In] string TextString);
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020009)]
+        void NavigateBlank();
+        [DispId(0x6002000a), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        bool IsBusy();
+        /// <summary>
+        /// cmdID and cmdexecopt use the standard SHDocVw OLECMDID and OLECMDEXECOPT enumerations.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x6002000b)]
+        void ExecWB([In] OLECMDID cmdID, [In] OLECMDEXECOPT cmdexecopt);
     }
 }

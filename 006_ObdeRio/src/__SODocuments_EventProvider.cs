@@ -120,7 +120,7 @@ namespace ObdeRio
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     __SODocuments_SinkHelper helper = (__SODocuments_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -155,7 +155,7 @@ namespace ObdeRio
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     __SODocuments_SinkHelper helper = (__SODocuments_SinkHelper) this.m_aEventSinkHelpers[i];
@@ -187,7 +187,7 @@ namespace ObdeRio
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     __SODocuments_SinkHelper helper = (__SODocuments_SinkHelper) this.m_aEventSinkHelpers[i];
