@@ -10,6 +10,11 @@ Public Class QuaraNorTests
         History.Add(Unit("during replay", "x", "y"))
     End Sub
 
+    Private Sub History_AfterUndoOrRedo(ByVal MasterKey As String) Handles History.AfterUndo, History.AfterRedo
+        ' Nor one that records a change once the undo or redo is done.
+        History.Add(Unit("after replay", "x", "y"))
+    End Sub
+
     Private Sub History_OnUndoStateChange(ByVal Supported As Boolean) Handles History.OnUndoStateChange
         UndoStates.Add(Supported)
     End Sub

@@ -307,6 +307,7 @@ Public Class QuaraNorApplication
     ' When undo and redo process... they remove them from one list and add it to the next.
     Private Sub ProcessUndo(Optional ByRef LastMasterKey As String = "")
         On Error Resume Next
+        Dim WasProtected As Boolean = iProtected
         ProtectHsitory()
         Dim o As UndoRedoUnit
 
@@ -323,11 +324,13 @@ Public Class QuaraNorApplication
             End If
             LastMasterKey = o.MasterKey
         End If
-        UnProtectHsitory()
+        ' Undo and Redo keep the history protected until their own handlers have run.
+        If Not WasProtected Then UnProtectHsitory()
     End Sub
 
     Private Sub ProcessRedo(Optional ByRef LastMasterKey As String = "")
         On Error Resume Next
+        Dim WasProtected As Boolean = iProtected
         ProtectHsitory()
         Dim o As UndoRedoUnit
         o = CType(m_RedoCol.Item(GetNextRedoIndex), UndoRedoUnit)
@@ -341,7 +344,8 @@ Public Class QuaraNorApplication
             End If
             LastMasterKey = o.MasterKey
         End If
-        UnProtectHsitory()
+        ' Undo and Redo keep the history protected until their own handlers have run.
+        If Not WasProtected Then UnProtectHsitory()
     End Sub
 
 #End Region
