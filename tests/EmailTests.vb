@@ -75,5 +75,9 @@ Public Class EmailTests
             Assert.Equal(RALMETEC.Utility.EmailClass.EnumEmailStatus.Success, Mail.EmailStatus)
             Assert.Equal(New String() {"a@example.org", "b@example.org"}, Port25.Messages.Single.Item2.ToArray)
         End Using
+        ' With no server listening, the send fails and says why.
+        Mail.Send()
+        Assert.Equal(RALMETEC.Utility.EmailClass.EnumEmailStatus.Failed, Mail.EmailStatus)
+        Assert.False(String.IsNullOrEmpty(Mail.ErrorMessage))
     End Sub
 End Class

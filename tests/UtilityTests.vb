@@ -79,7 +79,13 @@ Public Class FileOperationsTests
         IO.Directory.CreateDirectory(PathOf("old"))
         Files.BackupFile(Source, PathOf("old"))
         Files.BackupFile(Source, PathOf("old"))
-        Assert.Equal(New String() {"data_1.xml", "data_2.xml"}, IO.Directory.GetFiles(PathOf("old")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+        Files.WriteToFile(PathOf("notes"), "n")
+        Files.BackupFile(PathOf("notes"), PathOf("old"))
+        Files.WriteToFile(PathOf("a.b.c"), "abc")
+        Files.BackupFile(PathOf("a.b.c"), PathOf("old"))
+        Assert.Equal(New String() {"a.b_1.c", "data_1.xml", "data_2.xml", "notes_1"}, IO.Directory.GetFiles(PathOf("old")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+        ' A failed copy is passed on, so a backup is not deleted after it.
+        Assert.ThrowsAny(Of Exception)(Sub() Files.CopyFile(PathOf("none.xml"), PathOf("none.xml.bk01")))
     End Sub
 
     <Fact>
@@ -93,6 +99,9 @@ Public Class FileOperationsTests
         Assert.Equal(New Object() {"x", 2}, CType(Files.ReadObject(PathOf("list.bin")), ArrayList).ToArray)
         Files.WriteToFile(PathOf("text.txt"), "héllo")
         Assert.Equal("héllo", Files.ReadAllTextFile(PathOf("text.txt")))
+        ' Failures are passed on.
+        Assert.ThrowsAny(Of Exception)(Sub() Files.WriteObject(PathOf("list.bin"), New ArrayList From {Me}))
+        Assert.ThrowsAny(Of Exception)(Sub() Files.WriteToFile(PathOf("missing/text.txt"), "x"))
     End Sub
 End Class
 
@@ -146,6 +155,11 @@ Public Class DateOperationsTests
         Assert.Equal(#12/31/2026 11:59:00 PM#, Dates.GetStartEndDateBasedOnViewStyle(Pivot, RALMETEC.Utility.DateOperations.DateRangeScopeEnum.iMonth, False))
         Assert.Equal(#1/1/2026 12:01:00 AM#, Dates.GetStartEndDateBasedOnViewStyle(Pivot, RALMETEC.Utility.DateOperations.DateRangeScopeEnum.iYear, True))
         Assert.Equal(Today.AddMinutes(1), Dates.GetStartEndDateBasedOnViewStyle(Pivot, RALMETEC.Utility.DateOperations.DateRangeScopeEnum.iToday, True))
+        ' A day-first culture gives the same dates.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Assert.Equal(#12/1/2026 12:01:00 AM#, Dates.GetFirstLastDayofTheMonth(Pivot, True))
+        Assert.Equal(#12/31/2026 11:59:00 PM#, Dates.GetFirstLastDayofTheYear(Pivot, False))
+        Assert.Equal(#2/29/2024#, Dates.ResolveDate(2, 31, 2024))
     End Sub
 End Class
 
@@ -173,6 +187,7 @@ Public Class HTMLOperationsTests
         Assert.Equal("<p>Hi</p> ", Html.InnerHTMLBody(Page))
         Assert.Equal("x [b]y[b]", Html.ReplaceHTMLTags("x <b>y</b>", "b", "[b]"))
         Assert.Equal("x y", Html.RemoveHTMLTags("x <b>y</b>", "<b>"))
+        Assert.Equal("x y<br>", Html.RemoveHTMLTags("x <b class='k'>y</b><br>", "b"))
         Assert.Equal("Hi", Html.RemoveAllHTMLTags("<p class='a'>Hi</p>"))
     End Sub
 End Class

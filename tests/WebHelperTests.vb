@@ -29,11 +29,12 @@ Public Class WebHelperTests
     Public Sub PathsOfTheRequestAndItsApplication()
         Dim v = Values("path.util")
         Assert.Equal("http", v("Protocol"))
-        Assert.Equal("http://127.0.0.1/app/", v("ProtocolAndHost"))
+        Assert.Equal("http://127.0.0.1:8080/app/", v("ProtocolAndHost"))
         Assert.Equal("/app", v("ApplicationPath"))
         Dim Root As String = v("PhysicalApplicationPath")
         Assert.Equal((Root & "files/report.txt").Replace("/", "\"), v("UrlToPhysicalPath"))
-        Assert.Equal("http://127.0.0.1/app/files/report.txt", v("PhysicalPathToUrl"))
+        Assert.Equal(v("UrlToPhysicalPath"), v("FullUrlToPhysicalPath"))
+        Assert.Equal("http://127.0.0.1:8080/app/files/report.txt", v("PhysicalPathToUrl"))
         Assert.Equal("../files/report.txt", v("RelativeURL"))
         Assert.Equal("path.util", v("PageName"))
         Assert.Equal("/app/path.util", v("PageVirtualPath"))
@@ -43,8 +44,8 @@ Public Class WebHelperTests
     <Fact>
     Public Sub AFilesIconIsItsExtensionsGifOrTheDefault()
         Dim v = Values("icon.util")
-        Assert.Equal("http://127.0.0.1/app/icons/icon_pdf.gif", v("Pdf"))
-        Assert.Equal("http://127.0.0.1/app/icons/icon_default.gif", v("Other"))
+        Assert.Equal("http://127.0.0.1:8080/app/icons/icon_pdf.gif", v("Pdf"))
+        Assert.Equal("http://127.0.0.1:8080/app/icons/icon_default.gif", v("Other"))
     End Sub
 
     <Fact>
@@ -52,6 +53,12 @@ Public Class WebHelperTests
         Dim Page As String = Site.Run("form.util", "", "name=Ann&city=Oslo")
         Assert.Contains("<input type=""hidden"" name=""name"" id=""name"" value=""Ann"" />", Page)
         Assert.Contains("<input type=""hidden"" name=""city"" id=""city"" value=""Oslo"" />", Page)
+        Assert.Contains("<input type=""hidden"" name=""step"" id=""step"" value=""1"" />", Page)
+        ' On a postback, the named field keeps its posted value and the page's state is not doubled.
+        Dim State As String = Text.RegularExpressions.Regex.Match(Page, "__VIEWSTATE"" value=""([^""]*)""").Groups(1).Value
+        Page = Site.Run("form.util", "", "step=2&__VIEWSTATE=" & Uri.EscapeDataString(State))
+        Assert.Contains("<input type=""hidden"" name=""step"" id=""step"" value=""2"" />", Page)
+        Assert.Single(Text.RegularExpressions.Regex.Matches(Page, "name=""__VIEWSTATE""").Cast(Of Object))
     End Sub
 End Class
 

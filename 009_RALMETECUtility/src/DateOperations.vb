@@ -84,8 +84,8 @@ Public Class DateOperations
 
     ''' <summary>
     ''' The month is clamped to 1 to 12. If the day does not make a valid date, the last day of the
-    ''' month is used, e.g. 2/30/2023 gives 2/28/2023. The string is month-first and is parsed under
-    ''' the current culture.
+    ''' month is used, e.g. 2/30/2023 gives 2/28/2023. The string is year-month-day, which parses the
+    ''' same under every culture.
     ''' </summary>
     Public Function ResolveDate(ByVal iMonth As Integer, ByVal iDay As Integer, ByVal iYear As Integer) As Date
         Dim sDate As String
@@ -93,13 +93,13 @@ Public Class DateOperations
         If iMonth > 12 Then iMonth = 12
         If iMonth < 1 Then iMonth = 1
 
-        sDate = iMonth.ToString & "/" & iDay.ToString & "/" & iYear.ToString
+        sDate = iYear.ToString & "-" & iMonth.ToString & "-" & iDay.ToString
 
         If Not IsDate(sDate) Then
 
             ' deduce the day
             iDay = DateTime.DaysInMonth(iYear, iMonth)
-            sDate = iMonth.ToString & "/" & iDay.ToString & "/" & iYear.ToString
+            sDate = iYear.ToString & "-" & iMonth.ToString & "-" & iDay.ToString
         End If
         Return CDate(sDate)
 
@@ -170,7 +170,7 @@ Public Class DateOperations
             sPivotDate = CDate("1/1/" & sPivotDate.Year)
             Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnFirstHourMinute)
         Else
-            sPivotDate = CDate("12/31/" & sPivotDate.Year)
+            sPivotDate = New Date(sPivotDate.Year, 12, 31)
             Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnFirstHourMinute)
         End If
     End Function
@@ -178,7 +178,7 @@ Public Class DateOperations
     ''' End of month is the first of the next month less one day, e.g. February 2024 gives the 29th.
     ''' </summary>
     Public Function GetFirstLastDayofTheMonth(ByVal sPivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
-        sPivotDate = CDate(CStr(Month(sPivotDate)) & "/1/" & CStr(Year(sPivotDate)))
+        sPivotDate = New Date(Year(sPivotDate), Month(sPivotDate), 1)
         If ReturnFirstHourMinute = True Then
             Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnFirstHourMinute)
         Else

@@ -88,14 +88,15 @@ Public Class EmailClass
         If HasAttachments Then
 
             For Each oItem In Attachments
+                ' The names are joined with a character that no path holds, so a comma stays.
                 If sValue = vbNullString Then
                     sValue = oItem.Filename
                 Else
-                    sValue = sValue & "," & oItem.Filename
+                    sValue = sValue & ControlChars.NullChar & oItem.Filename
                 End If
             Next
             Try
-                sReturn = sValue.Split(",")
+                sReturn = sValue.Split(ControlChars.NullChar)
             Catch
             End Try
 
@@ -224,6 +225,7 @@ ExitSendASPMail4:
                 If ErrorMode = EnumEmailErrorMode.ShowErrorsInClient Then
                     Throw New Exception(_ErrorMessage)
                 End If
+                Exit Sub
             End If
 
             Try
@@ -241,6 +243,9 @@ ExitSendASPMail4:
         Else
 
             oObject = _MailerInterOp
+            ' The same mailer serves every send, so the last send's recipients and files go.
+            oObject.ClearRecipients()
+            oObject.ClearAttachments()
 
         End If
 
@@ -398,9 +403,10 @@ ExitSendASPMail4:
                 Try
                     SmtpMail.Send(CDO)
                     _EmailStatus = EmailClass.EnumEmailStatus.Success
-                Catch
+                Catch ex As Exception
+                    _ErrorMessage = ex.Message
                     If ErrorMode = EnumEmailErrorMode.ShowErrorsInClient Then
-                        Throw New Exception
+                        Throw New Exception(_ErrorMessage, ex)
                     End If
                     _EmailStatus = EmailClass.EnumEmailStatus.Failed
 

@@ -233,7 +233,7 @@ Public Class FileOperations
         End Try
 
         'if no backup exists then get the first file
-        If BackupFiles.Length = 0 Then
+        If BackupFiles Is Nothing OrElse BackupFiles.Length = 0 Then
 
             BackFileCount = 1
 
@@ -315,9 +315,10 @@ Public Class FileOperations
 
         ' figure out the file's name without extension and extension
         ' separate the file name and create a UniqueName consisting of file name an underscore and the iteration of the loop.
-        FileName = Left(strTempName, InStr(strTempName, ".") - 1)
+        ' A name without a dot has no extension.
+        FileName = Left(strTempName, IIf(InStrRev(strTempName, ".") > 0, InStrRev(strTempName, ".") - 1, Len(strTempName)))
         ' separate the extension
-        Extention = Right(strTempName, Len(strTempName) - InStrRev(strTempName, "."))
+        Extention = Mid(strTempName, Len(FileName) + 1)
 
         ' make sure that the TargetFolder ends in a \
         If Not Microsoft.VisualBasic.Right(TargetFolder, 1) = "\" Then
@@ -329,7 +330,7 @@ Public Class FileOperations
 
         While IsUnique = False
             i = i + 1
-            strTempName = TargetFolder & FileName & "_" & CStr(i) & "." & Extention
+            strTempName = TargetFolder & FileName & "_" & CStr(i) & Extention
             If FileExist(strTempName) = False Then
                 ' copy the file from the SourceFileFolder to the new FileFolder
                 CopyFile(SourceFileFolder, strTempName)
@@ -469,10 +470,8 @@ Public Class FileOperations
         Dim Cancel As Boolean = False
         RaiseEvent BeforeFileCopy(SourceFilePath, TargetFilePath, Cancel)
         If Not Cancel Then
-            Try
-                File.Copy(SourceFilePath, TargetFilePath, Overwrite)
-            Catch
-            End Try
+            ' A failed copy passes its error on, and AfterFileCopy is not raised for it.
+            File.Copy(SourceFilePath, TargetFilePath, Overwrite)
             RaiseEvent AfterFileCopy(SourceFilePath, TargetFilePath)
         End If
     End Sub
@@ -582,9 +581,9 @@ Public Class FileOperations
         Dim binForm As New BinaryFormatter()
         Try
             binForm.Serialize(WriteStream, SerializableObject)
-        Catch
+        Finally
+            WriteStream.Close()
         End Try
-        WriteStream.Close()
     End Sub
     Public Sub WriteToFile(ByVal Path As String, ByVal d As DataSet)
         WriteToFile(Path, d.GetXml())
@@ -596,12 +595,12 @@ Public Class FileOperations
     End Sub
     ' Will create new Text file
     Public Sub WriteToFile(ByVal Path As String, ByVal TextString As String, ByVal e As System.Text.Encoding)
+        Dim stm As New StreamWriter(Path, False, e)
         Try
-            Dim stm As New StreamWriter(Path, False, e)
             stm.Write(TextString)
             stm.Flush()
+        Finally
             stm.Close()
-        Catch
         End Try
     End Sub
     Public Sub WriteToFile(ByVal Path As String, ByVal TextString As String)

@@ -64,11 +64,11 @@ Public Class HTMLOperations
 
     End Function
     Public Function ConvertToSafeHTML(ByVal HTMLCode As String) As String
-        ' Only angle brackets are escaped; ConvertFromSafeHTML reverses exactly these two.
-        Return HTMLCode.Replace("<", "&lt;").Replace(">", "&gt;")
+        ' The ampersand and angle brackets are escaped; ConvertFromSafeHTML reverses exactly these.
+        Return HTMLCode.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;")
     End Function
     Public Function ConvertFromSafeHTML(ByVal SafeHTMLCode As String) As String
-        Return SafeHTMLCode.Replace("&lt;", "<").Replace("&gt;", ">")
+        Return SafeHTMLCode.Replace("&lt;", "<").Replace("&gt;", ">").Replace("&amp;", "&")
     End Function
     Public Function WrapHTMLPartWithHTMLTags(ByVal HTMLCodePart As String) As String
 
@@ -117,9 +117,9 @@ Public Class HTMLOperations
     End Function
     Public Function ReplaceHTMLTags(ByVal HTML As String, ByVal TagID As String, ByVal ReplaceString As String) As String
 
-        ' TagID is used as regex text. "b" matches both "<b>" and "</b>", and an empty TagID
-        ' matches every tag.
-        Return Regex.Replace(HTML, "<[^>]*" & TagID & ">", ReplaceString, RegexOptions.IgnoreCase)
+        ' TagID is used as regex text. "b" matches "<b>", "<b class='x'>" and "</b>" but not
+        ' "<br>", and an empty TagID matches every tag.
+        Return Regex.Replace(HTML, "<" & If(TagID = "", "", "/?" & TagID & "\b") & "[^>]*>", ReplaceString, RegexOptions.IgnoreCase)
 
 
     End Function

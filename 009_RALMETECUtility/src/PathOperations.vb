@@ -137,9 +137,9 @@ Public Class PathOperations
     Public Function GetProtocolAndHost(Optional ByVal IncludeVirtualApplicationPath As Boolean = True) As String
 
         If IncludeVirtualApplicationPath Then
-            Return EnsureValidFolderPath(GetProtocol() & "://" & Request().Url.Host & VirtualApplicationPath, True)
+            Return EnsureValidFolderPath(GetProtocol() & "://" & Request().Url.Authority & VirtualApplicationPath, True)
         Else
-            Return EnsureValidFolderPath(GetProtocol() & "://" & Request().Url.Host, True)
+            Return EnsureValidFolderPath(GetProtocol() & "://" & Request().Url.Authority, True)
         End If
 
     End Function

@@ -29,6 +29,7 @@ Public Class UtilityPage
                     Show("ApplicationPath", .VirtualApplicationPath)
                     Show("PhysicalApplicationPath", .PhysicalApplicationPath)
                     Show("UrlToPhysicalPath", .UrlToPhysicalPath("files/report.txt"))
+                    Show("FullUrlToPhysicalPath", .UrlToPhysicalPath(.GetProtocolAndHost & "files/report.txt"))
                     Show("PhysicalPathToUrl", .PhysicalPathToUrl(.PhysicalApplicationPath & "files/report.txt"))
                     Show("RelativeURL", .VirtualURLtoRelativeURL("/files/report.txt"))
                     Show("PageName", .GetThisPageName)
@@ -39,7 +40,7 @@ Public Class UtilityPage
                 Show("Pdf", Hub.Icon.GetIconAsURL(Me, "icons", "report.pdf", "icon_", "icon_default.gif"))
                 Show("Other", Hub.Icon.GetIconAsURL(Me, "icons", "report.xyz", "icon_", "icon_default.gif"))
             Case "form"
-                Hub.WebControl.CaptureFormFieldsAndRenderHidden(Me, "", "")
+                Hub.WebControl.CaptureFormFieldsAndRenderHidden(Me, "step", "1")
         End Select
     End Sub
 

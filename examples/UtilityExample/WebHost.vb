@@ -61,6 +61,11 @@ Public Class WebHost
             Return MyBase.GetKnownRequestHeader(index)
         End Function
 
+        ' The site is served on port 8080, as a development server is, so URLs carry the port.
+        Public Overrides Function GetLocalPort() As Integer
+            Return 8080
+        End Function
+
         ' A web server such as IIS gives the page's virtual path as PATH_INFO.
         Public Overrides Function GetPathInfo() As String
             Return GetFilePath()

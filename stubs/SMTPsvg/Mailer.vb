@@ -1,6 +1,6 @@
 ' Stand-in for the SMTPsvg.Mailer mail component: the members that EmailClass calls, sending one
 ' message to all its recipients through SMTP with the framework's SmtpClient. RemoteHost may name a
-' port as "host:port".
+' port as "host:port". Recipients and attachments stay until they are cleared.
 <System.Runtime.InteropServices.ProgId("SMTPsvg.Mailer")>
 Public Class Mailer
     Public RemoteHost As String
@@ -20,9 +20,16 @@ Public Class Mailer
         Attachments.Add(Path)
     End Sub
 
+    Public Sub ClearRecipients()
+        Recipients.Clear()
+    End Sub
+
+    Public Sub ClearAttachments()
+        Attachments.Clear()
+    End Sub
+
     ''' <summary>
-    ''' True when the SMTP server took the message. The recipients and attachments go with it, so the
-    ''' next message starts with none.
+    ''' True when the SMTP server took the message.
     ''' </summary>
     Public Function SendMail() As Boolean
         Try
@@ -45,9 +52,6 @@ Public Class Mailer
             Return True
         Catch
             Return False
-        Finally
-            Recipients.Clear()
-            Attachments.Clear()
         End Try
     End Function
 End Class
