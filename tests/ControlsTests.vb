@@ -118,10 +118,15 @@ Public Class FilePickerTests
         ' Clicking the selected file again raises the list's change once more.
         Raise(Picker.List, "OnSelectedIndexChanged", EventArgs.Empty)
         Assert.Equal(New String() {IO.Path.Combine(Root, "notes/c.txt")}, Selected.ToArray)
+        Picker.List.Items(0).Selected = False
+        Assert.Equal(1, NoneSelected)
+        Assert.Single(Selected)
+        Picker.ShowBrowseInternet = True
+        Assert.True(Picker.ShowBrowseInternet)
         Tabs.SelectedIndex = Tabs.TabCount - 1
         WhenDialogOpens(Sub(f) Press(f, "Cancel"))
         CType(Picker.Controls.Find("btnLocateFile", True)(0), Button).PerformClick()
-        Assert.Equal(1, NoneSelected)
+        Assert.Equal(2, NoneSelected)
         AnswerFileDialog(IO.Path.Combine(Root, "docs/b.txt"), 1)
         CType(Picker.Controls.Find("btnLocateFile", True)(0), Button).PerformClick()
         Assert.Equal(IO.Path.Combine(Root, "docs/b.txt"), Selected.Last)

@@ -40,14 +40,17 @@ Public Class FilePicker
     <CategoryAttribute("FilePicker"), _
     BrowsableAttribute(True)> Public Property ShowBrowseInternet() As Boolean
         Get
-            ' Control.Visible reads False while any parent is hidden. Since GroupBox1 starts
-            ' hidden, this returns False until the Browse tab is shown, whatever was last set.
-            Return Me.ButtonLocateURL.Visible
+            ' Control.Visible reads False while any parent is hidden, so the set value is kept
+            ' apart from the button.
+            Return _ShowBrowseInternet
         End Get
         Set(ByVal Value As Boolean)
+            _ShowBrowseInternet = Value
             Me.ButtonLocateURL.Visible = Value
         End Set
     End Property
+
+    Private _ShowBrowseInternet As Boolean = True
 
     Private _SBLFILESKEY As Object = "_@#!!!!"
 
@@ -115,9 +118,8 @@ Public Class FilePicker
             Else
                 _Filter = "*.*"
             End If
-            ' Only the current tab's list is rebuilt. The set of tabs keeps reflecting the old
-            ' filter until UpdateView runs.
-            UpdateFilelist()
+            ' The tabs and the current tab's list are rebuilt for the new filter.
+            UpdateView()
 
         End Set
     End Property
@@ -543,10 +545,9 @@ Public Class FilePicker
     Private Sub ListView1_SelectedIndexChanged(ByVal z As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
 
         Try
-            ' A deselection passes Nothing here, and VB treats Nothing as equal to "".
-            ' AfterFileSelected is then raised with Nothing unless the last path was already
-            ' empty.
-            SelectFile(CStr(BuildPathBasedOnSelectedTab()))
+            ' A deselection gives Nothing here, and raises AfterNoFileSelected.
+            Dim Path As Object = BuildPathBasedOnSelectedTab()
+            If Path Is Nothing Then SelectNoFile() Else SelectFile(CStr(Path))
         Catch
         End Try
     End Sub

@@ -29,6 +29,7 @@ Public Class FilePickerUITypeEditor
         End Try
         Dim dlgr As DialogResult = osets.ShowDialog
         setting = osets.SelectedPath
+        osets.Dispose()
         If dlgr = DialogResult.OK Then
             Return setting
         Else
