@@ -187,6 +187,22 @@ Public Class RiskAssessmentTests
         Host.RenderHTML(Path & "page")
         Assert.Contains("Risk Assessment Risk Summary -  27% Risk", IO.File.ReadAllText(Path & "page"))
         Assert.Contains("New Risk Item  - 80% Risk", IO.File.ReadAllText(Path & "page"))
+        ' Rendering loads the data into an assessment of its own, which is then no longer loading.
+        Dim Rendered As New QuaneDex.Addins.RiskApplication
+        Rendered.LoadState(Host.SaveData)
+        Assert.False(Rendered.IsLoading)
+        ' A file that can't be written is reported.
+        Dim Reported As String = Nothing
+        WhenDialogOpens(Sub(f)
+                            WhenDialogOpens(Sub(m)
+                                                Reported = m.Text
+                                                m.Close()
+                                            End Sub)
+                            f.Controls.OfType(Of ComboBox).First(Function(b) b.DropDownStyle <> ComboBoxStyle.DropDownList).Text = "/proc/summary.htm"
+                            CType(f.AcceptButton, Button).PerformClick()
+                        End Sub)
+        Host.RunCommand(appFileSaveImage)
+        Assert.Equal("Save As...", Reported)
     End Sub
 
     <Fact>

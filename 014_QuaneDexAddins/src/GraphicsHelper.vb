@@ -137,13 +137,13 @@ Public Class GraphicsHelper
         ' For CutOut (0,0,200,20) the points are (10,0),(0,10),(10,20) on the left and
         ' (190,20),(200,10),(190,0) on the right.
         LeftPoints = New Point(2) {New Point(CutOut.X + (CutOut.Height / f), CutOut.Y), _
-                                    New Point(CutOut.X, (CutOut.Height / 2)), _
-                                    New Point(CutOut.X + (CutOut.Height / f), CutOut.Height)}
+                                    New Point(CutOut.X, CutOut.Y + (CutOut.Height / 2)), _
+                                    New Point(CutOut.X + (CutOut.Height / f), CutOut.Bottom)}
 
         Dim RightPoints() As Point
-        RightPoints = New Point(2) {New Point(CutOut.Width - (CutOut.Height / f), CutOut.Height), _
-                                New Point(CutOut.Width, (CutOut.Height / 2)), _
-                                New Point(CutOut.Width - (CutOut.Height / f), CutOut.Y)}
+        RightPoints = New Point(2) {New Point(CutOut.Right - (CutOut.Height / f), CutOut.Bottom), _
+                                New Point(CutOut.Right, CutOut.Y + (CutOut.Height / 2)), _
+                                New Point(CutOut.Right - (CutOut.Height / f), CutOut.Y)}
 
 
         ' With the example above this gives (11,1,179,24).
@@ -247,11 +247,11 @@ Public Class GraphicsHelper
         ' runs through (0,0),(10,20),(0,40).
         Dim cp1() As Point = {New Point(Area.X, Area.Y), _
                                 New Point((Area.X + (Area.Height / Cut)), (Area.Y + Area.Height / 2)), _
-                                New Point(Area.X, Area.Height)}
+                                New Point(Area.X, Area.Bottom)}
 
-        Dim cp2() As Point = {New Point((Area.Width), (Area.Y)), _
-                                New Point(Area.Width - (Area.Height / Cut), (Area.Y + Area.Height / 2)), _
-                                New Point((Area.Width), (Area.Height))}
+        Dim cp2() As Point = {New Point((Area.Right), (Area.Y)), _
+                                New Point(Area.Right - (Area.Height / Cut), (Area.Y + Area.Height / 2)), _
+                                New Point((Area.Right), (Area.Bottom))}
 
 
         'hyroglyphetic but much cleaner

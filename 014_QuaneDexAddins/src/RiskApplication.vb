@@ -236,15 +236,15 @@ Friend Class RiskApplication
         Try
             With Write
                 ' OnFileSaved is raised only if both the delete and the write complete without
-                ' throwing; failures raise nothing.
+                ' throwing; a failure is reported instead.
                 .DeleteFile(Filename)
                 .WriteFile(Filename, s)
             End With
 
             RaiseEvent OnFileSaved(Filename)
 
-        Catch
-
+        Catch ex As Exception
+            MsgBox("Could not save " & Filename & ": " & ex.Message, MsgBoxStyle.Exclamation, "Save As...")
         End Try
 
     End Sub
@@ -521,6 +521,7 @@ Friend Class RiskApplication
         End Try
 
         RaiseEvent BeforeLoadDataComplete()
+        _IsLoading = False
         ' Unlock before Clear, so undo history starts from the loaded state.
         UndoRedo.UnLockHistory()
         UndoRedo.Clear()

@@ -288,7 +288,7 @@ Public Class RiskGroup
         TitleBounds = Rectangle.FromLTRB(b.Left, b.Top _
         , b.Left + s.Width, b.Top + s.Height)
         e.DrawString(GetRiskTitle, Style.Font, _
-        New SolidBrush(Color.Black), TitleBounds.X, _
+        Brushes.Black, TitleBounds.X, _
         TitleBounds.Y)
 
     End Sub

@@ -680,7 +680,9 @@ Public Class RiskGroups
 
 
         With o
-            ' Closes the Td, Tr and Table tags.
+            ' Closes the Td, Tr, Table, Body and Html tags.
+            .RenderEndTag()
+            .RenderEndTag()
             .RenderEndTag()
             .RenderEndTag()
             .RenderEndTag()

@@ -833,12 +833,13 @@ Friend Class SOMediaApplication
         Try
             With sio
                 ' Any existing file is deleted before writing. On failure, OnFileSaved is not
-                ' raised.
+                ' raised and the failure is reported.
                 .DeleteFile(Filename)
                 .WriteFile(Filename, s)
             End With
             RaiseEvent OnFileSaved(Filename)
-        Catch
+        Catch ex As Exception
+            MsgBox("Could not save " & Filename & ": " & ex.Message, MsgBoxStyle.Exclamation, "Save As...")
         End Try
     End Sub
 

@@ -708,6 +708,7 @@ Partial Public NotInheritable Class SORiskAssessment
         Select Case e.KeyCode
             Case Keys.Delete
                 _App.Items.DeleteSelected()
+                _App.Redraw()
         End Select
     End Sub
 

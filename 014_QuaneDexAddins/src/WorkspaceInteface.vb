@@ -67,10 +67,7 @@ Public Class WorkspaceInteface
     ''' </summary>
     Friend Sub OpenInNewWindow(ByVal URL As String)
         Try
-            Try
-                Process.Start(URL)
-            Catch
-            End Try
+            Process.Start(URL)
         Catch
             MsgBox("Could not open URL ' " & URL & " ", , "  ")
         End Try

@@ -80,8 +80,10 @@ Friend NotInheritable Class RALMETECClassAutomation
                             End Try
                         End Try
                     Else
+                        ' Other types, such as Decimal, Byte or a nullable type, take the value
+                        ' converted to that type.
                         Try
-                            Value = CStr(Value)
+                            Value = Convert.ChangeType(Value, If(Nullable.GetUnderlyingType(ObjectType), ObjectType))
                         Catch
                         End Try
                     End If
@@ -89,14 +91,15 @@ Friend NotInheritable Class RALMETECClassAutomation
         Catch
         End Try
         If ObjectType.IsEnum Then
-            o.GetType.GetProperty(PropertyName).SetValue(o, System.Enum.ToObject(o.GetType.GetProperty(PropertyName).PropertyType, Value), Nothing)
-        Else
-            Dim m As MemberTypes = o.GetType.GetMember(PropertyName)(0).MemberType
-            If m = MemberTypes.Field Then
-                o.GetType.GetField(PropertyName).SetValue(o, Value)
-            ElseIf m = MemberTypes.Property Then
-                o.GetType.GetProperty(PropertyName).SetValue(o, Value, Nothing)
-            End If
+            ' A member name is parsed; a number is taken as the value. The field or property is
+            ' then set as any other.
+            If TypeOf Value Is String Then Value = System.Enum.Parse(ObjectType, Value) Else Value = System.Enum.ToObject(ObjectType, Value)
+        End If
+        Dim Kind As MemberTypes = o.GetType.GetMember(PropertyName)(0).MemberType
+        If Kind = MemberTypes.Field Then
+            o.GetType.GetField(PropertyName).SetValue(o, Value)
+        ElseIf Kind = MemberTypes.Property Then
+            o.GetType.GetProperty(PropertyName).SetValue(o, Value, Nothing)
         End If
     End Sub
 
