@@ -51,6 +51,12 @@ Public Class DrawingPadTests
         Window.Width += 40
         Application.DoEvents()
         Assert.NotEqual(Color.Red.ToArgb, Pixel(50, 20))
+        ' A canvas with no height, as in a minimised window, keeps its drawing.
+        Stroke(MouseButtons.Left, 20)
+        Pad.Dock = DockStyle.None
+        Pad.Height = 0
+        Application.DoEvents()
+        Assert.Equal(Color.Red.ToArgb, Pixel(50, 20))
     End Sub
 
     <Fact>

@@ -189,14 +189,14 @@ Public Class GraphicFunctions
 
 		Dim iScan As New IntPtr()
 		iScan = imageData.Scan0
-		Dim ReturnPointerValue As Integer
+		Dim ReturnPointerValue As IntPtr
 
 		' A negative stride means rows run bottom-up in memory, and this gives the lowest
 		' address of the block.
 		If (imageData.Stride > 0) Then
-			ReturnPointerValue = CType(iScan.ToInt32(), Integer)
+			ReturnPointerValue = iScan
 		Else
-			ReturnPointerValue = CType(((iScan.ToInt32()) + imageData.Stride * (dY - 1)), Integer)
+			ReturnPointerValue = New IntPtr(iScan.ToInt64() + imageData.Stride * (dY - 1))
 		End If
 
 
@@ -251,7 +251,7 @@ Public Class GraphicFunctions
 End Class
 
 Public Class win32api
-	Public Declare Auto Sub CopyArrayTo Lib "KERNEL32.DLL" Alias "RtlMoveMemory" (ByVal hpvDest As Integer, ByVal hpvSource() As [Byte], ByVal cbCopy As Integer)
+	Public Declare Auto Sub CopyArrayTo Lib "KERNEL32.DLL" Alias "RtlMoveMemory" (ByVal hpvDest As IntPtr, ByVal hpvSource() As [Byte], ByVal cbCopy As Integer)
 	Public Sub New()
 		MyBase.New()
 	End Sub

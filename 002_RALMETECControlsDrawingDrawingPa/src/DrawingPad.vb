@@ -65,10 +65,11 @@ Public Class DrawingPad
 	End Property
 	''' <summary>
 	''' Replaces the bitmap with a blank one at client size, so earlier drawing is lost on clear
-	''' and on resize.
+	''' and on resize. A canvas with no width or height keeps the bitmap it has.
 	''' </summary>
 	Private Sub AllocateBitmap()
 		picCanvas.SetBounds(0, 0, Me.ClientSize.Width, Me.ClientSize.Height)
+		If picCanvas.Width < 1 Or picCanvas.Height < 1 Then Exit Sub
 		m_Bitmap = New Bitmap(picCanvas.Width, picCanvas.Height)
 		m_Graphics = Graphics.FromImage(m_Bitmap)
 		m_Graphics.Clear(BackColor)
@@ -90,7 +91,9 @@ Public Class DrawingPad
 	End Sub
 	Private Sub picCanvas_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picCanvas.MouseUp
 		_DrawingApplication.SetMouseState(e)
-		picCanvas.CreateGraphics.DrawImage(m_Bitmap, 0, 0)
+		Using g As Graphics = picCanvas.CreateGraphics
+			g.DrawImage(m_Bitmap, 0, 0)
+		End Using
 		DrawImage(m_Bitmap)
 	End Sub
 
