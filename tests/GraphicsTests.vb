@@ -59,14 +59,14 @@ Public Class GraphicsTests
         Assert.True(Wide > Narrow AndAlso Narrow > 0, Narrow & " " & Wide)
         Dim Bounds As RectangleF = Measure.GetOutBoundaries("Hi", SystemFonts.DefaultFont, New RectangleF(0, 0, 600, 300))
         Assert.True(Bounds.Width > 0 AndAlso Bounds.Width < 100 AndAlso Bounds.Height < 100, Bounds.ToString)
-        Dim Icons As New RALMETEC.Graphics.BraleNex
-        Assert.Equal(New Size(32, 32), Icons.ExtractIcon(SystemIcons.Information, RALMETEC.Graphics.BraleNex.enumIconSize.IconSize_32).Size)
+        Dim Icons As New RALMETEC.Graphics.IconExtractor
+        Assert.Equal(New Size(32, 32), Icons.ExtractIcon(SystemIcons.Information, RALMETEC.Graphics.IconExtractor.enumIconSize.IconSize_32).Size)
         Dim IconFile As String = IO.Path.Combine(Folder, "app.ICO")
         Using Stream As IO.FileStream = IO.File.Create(IconFile)
             SystemIcons.Information.Save(Stream)
         End Using
         Assert.True(Icons.IsIconFile(IconFile))
-        Assert.Equal(New Size(32, 32), Icons.ExtractIcon(IconFile, RALMETEC.Graphics.BraleNex.enumIconSize.IconSize_32).Size)
+        Assert.Equal(New Size(32, 32), Icons.ExtractIcon(IconFile, RALMETEC.Graphics.IconExtractor.enumIconSize.IconSize_32).Size)
     End Sub
 End Class
 

@@ -209,12 +209,12 @@ Public Class FilePicker
 
     Private Sub AddIcon(ByVal Path As String, ByVal ImageKey As String)
         Dim i As System.Drawing.Image
-        Dim ic As System.Drawing.Icon = RALMETECIcon.ExtractIcon(Path, RALMETEC.Graphics.BraleNex.enumIconSize.IconSize_16, 0)
+        Dim ic As System.Drawing.Icon = RALMETECIcon.ExtractIcon(Path, RALMETEC.Graphics.IconExtractor.enumIconSize.IconSize_16, 0)
         i = ic.ToBitmap
         ic.Dispose()
         Me.ImageList16.Images.Add(i)
 
-        ic = RALMETECIcon.ExtractIcon(Path, RALMETEC.Graphics.BraleNex.enumIconSize.IconSize_32, 0)
+        ic = RALMETECIcon.ExtractIcon(Path, RALMETEC.Graphics.IconExtractor.enumIconSize.IconSize_32, 0)
         i = ic.ToBitmap
         ic.Dispose()
         Me.ImageList32.Images.Add(i)
@@ -299,7 +299,7 @@ Public Class FilePicker
     End Function
 
     Private Sub BuildFiles(ByVal Folder As String)
-        RALMETECIcon = New RALMETEC.Graphics.BraleNex
+        RALMETECIcon = New RALMETEC.Graphics.IconExtractor
 
 
         Dim File As String
@@ -399,7 +399,7 @@ Public Class FilePicker
         End Try
     End Sub
 
-    Private RALMETECIcon As New RALMETEC.Graphics.BraleNex
+    Private RALMETECIcon As New RALMETEC.Graphics.IconExtractor
 
     Private Function CreateFilter() As String
 
@@ -568,14 +568,14 @@ Public Class FilePicker
     End Sub
 
     Private Sub SetBrowsePanel(ByVal FilePath As String)
-        RALMETECIcon = New RALMETEC.Graphics.BraleNex
+        RALMETECIcon = New RALMETEC.Graphics.IconExtractor
 
         Me.FilePicture.Width = 32
         Me.FilePicture.Height = 32
         ' The type's icon comes from the shell. Where it can't be had, the picture stays empty.
         Try
             Me.FilePicture.Image = RALMETECIcon.ExtractIconByType( _
-                FilePath, RALMETEC.Graphics.BraleNex.SHGFIIconSize.IconSize_Large).ToBitmap
+                FilePath, RALMETEC.Graphics.IconExtractor.SHGFIIconSize.IconSize_Large).ToBitmap
         Catch
         End Try
         Me.lblFilePath.Text = FilePath

@@ -13,7 +13,7 @@ Imports System.Runtime.InteropServices
 ''' <item>Get the representation (string) of any file type (registered on the OS).</item>
 ''' </list>
 ''' </remarks>
-Public Class BraleNex
+Public Class IconExtractor
 
 #Region " API Declares "
 
@@ -57,14 +57,10 @@ Public Class BraleNex
     Private Const SHGFI_SMALLICON As Integer = &H1
     Private Const SHGFI_LARGEICON As Integer = &H0
 
-    Private nIndex = 0
-
     Private Const LARGE_ICON As Integer = 32
     Private Const SMALL_ICON As Integer = 16
 
     Private Const DI_NORMAL As Integer = 3
-
-    Private GlobalHandle As Integer
 
 #End Region
 
@@ -157,7 +153,7 @@ Public Class BraleNex
                                iSize, _
                                uFlags)
 
-        Return (HandleToIcon(sfInfo.hIcon.ToInt32, IIf(IconSize = SHGFIIconSize.IconSize_Small, enumIconSize.IconSize_16, enumIconSize.IconSize_32)))
+        Return (HandleToIcon(sfInfo.hIcon.ToInt32, If(IconSize = SHGFIIconSize.IconSize_Small, enumIconSize.IconSize_16, enumIconSize.IconSize_32)))
 
     End Function
 
@@ -173,9 +169,8 @@ Public Class BraleNex
     Public Function ExtractIcon(ByVal oIcon As Icon, ByVal IconSize As enumIconSize, ByVal IconIndex As Integer) As Icon
 
         Try
-            Dim oBmp As Icon = oIcon
             Dim s As New System.Drawing.Size(IconSize, IconSize)
-            Return (New Icon(oBmp, s))
+            Return (New Icon(oIcon, s))
 
         Catch
             Return Nothing
@@ -253,17 +248,17 @@ Public Class BraleNex
     ''' <summary>
     ''' The shell lookup offers only small and large, so 48 maps to large.
     ''' </summary>
-    Private Function ConvertToSHGIconSize(ByVal s As enumIconSize) As BraleNex.SHGFIIconSize
+    Private Function ConvertToSHGIconSize(ByVal s As enumIconSize) As IconExtractor.SHGFIIconSize
 
         Select Case s
             Case enumIconSize.IconSize_16
-                Return BraleNex.SHGFIIconSize.IconSize_Small
+                Return IconExtractor.SHGFIIconSize.IconSize_Small
 
             Case enumIconSize.IconSize_48
-                Return BraleNex.SHGFIIconSize.IconSize_Large
+                Return IconExtractor.SHGFIIconSize.IconSize_Large
 
             Case enumIconSize.IconSize_32
-                Return BraleNex.SHGFIIconSize.IconSize_Large
+                Return IconExtractor.SHGFIIconSize.IconSize_Large
 
         End Select
 

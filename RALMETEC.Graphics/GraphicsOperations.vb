@@ -38,7 +38,6 @@ Public Class GraphicsOperations
         ' The copy is drawn from, so the caller's image is only read. CropCoords Width and Height
         ' must be above zero, or the Bitmap constructor throws.
         Dim cropSource As Bitmap = New Bitmap(SourceImage)
-        Dim cropRectS As Rectangle = CropCoords
         Dim cropRectD As Rectangle
 
         'New Destination-Image with size = CropRect
@@ -51,7 +50,7 @@ Public Class GraphicsOperations
         cropRectD = New Rectangle(0, 0, CropCoords.Width, CropCoords.Height)
         ' Source and destination rectangles have the same size, so pixels copy 1:1. For example,
         ' (10,20,100,50) gives a 100x50 image taken from x 10-109 and y 20-69.
-        cropGraphic.DrawImage(cropSource, cropRectD, cropRectS.X, cropRectS.Y, cropRectS.Width, cropRectS.Height, GraphicsUnit.Pixel)
+        cropGraphic.DrawImage(cropSource, cropRectD, CropCoords.X, CropCoords.Y, CropCoords.Width, CropCoords.Height, GraphicsUnit.Pixel)
 
         cropGraphic.Dispose()
 
@@ -63,8 +62,7 @@ Public Class GraphicsOperations
     ''' Draws into BaseImage itself and returns that same object, not a copy.
     ''' </summary>
     Public Function DrawLine(ByRef BaseImage As Image, ByRef oPen As Pen, ByVal X1 As Single, ByVal Y1 As Single, ByVal X2 As Single, ByVal Y2 As Single) As System.Drawing.Image
-        Dim _
-            g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(BaseImage)
+        Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(BaseImage)
 
         g.CompositingQuality = CompositingQuality.HighQuality
         g.InterpolationMode = InterpolationMode.HighQualityBicubic
@@ -81,8 +79,7 @@ Public Class GraphicsOperations
 
     Public Function DrawText(ByRef BaseImage As Image, ByVal Text As String, ByRef oFont As Font, ByRef Brush As Brush, ByRef BoundingRectangle As RectangleF) As System.Drawing.Image
 
-        Dim _
-            g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(BaseImage)
+        Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(BaseImage)
 
         g.CompositingQuality = CompositingQuality.HighQuality
         g.InterpolationMode = InterpolationMode.HighQualityBicubic
@@ -123,8 +120,7 @@ Public Class GraphicsOperations
 
     Public Function OverlayImage(ByRef BaseImage As Image, ByRef OverLayImg As Image, ByRef R As Rectangle) As System.Drawing.Image
 
-        Dim _
-            g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(BaseImage)
+        Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(BaseImage)
 
         g.CompositingQuality = CompositingQuality.HighQuality
         g.InterpolationMode = InterpolationMode.HighQualityBicubic
@@ -140,16 +136,7 @@ Public Class GraphicsOperations
 
     Public Function OverlayImage(ByRef OverLayImg As Image, ByVal r As Rectangle) As System.Drawing.Image
 
-        Dim _
-            g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(_TargetImg)
-
-        g.CompositingQuality = CompositingQuality.HighQuality
-        g.InterpolationMode = InterpolationMode.HighQualityBicubic
-
-        g.DrawImage(OverLayImg, r)
-        g.Dispose()
-
-        Return _TargetImg
+        Return OverlayImage(_TargetImg, OverLayImg, r)
 
     End Function
 
@@ -269,7 +256,7 @@ Public Class GraphicsOperations
             _SourceImgFormat = _SourceImg.RawFormat
 
 
-            _SourceIsLoaded = Not (_SourceImg Is Nothing)
+            _SourceIsLoaded = _SourceImg IsNot Nothing
 
             Return _SourceIsLoaded
 
@@ -364,8 +351,7 @@ Public Class GraphicsOperations
                 Return System.Drawing.Imaging.ImageFormat.Bmp
             Case Else
                 ' Undefined enum values yield Nothing.
-                Dim iFormat As System.Drawing.Imaging.ImageFormat = Nothing
-                Return iFormat
+                Return Nothing
 
         End Select
 
@@ -384,16 +370,11 @@ Public Class GraphicsOperations
         ' This check is False only for an undefined format, since CorrectSaveFilename otherwise
         ' always writes a listed extension.
         If IsSupportedType(TargetFilePath) Then
-            If File.Exists(TargetFilePath) And OverWriteIfExist = True Then
+            If File.Exists(TargetFilePath) AndAlso OverWriteIfExist Then
                 File.Delete(TargetFilePath)
             End If
 
-            Select Case ImageFormat
-                Case EnumImageTypes.EnumImageTypes_BMPIndexed
-                    _TargetImg.Save(TargetFilePath, GetFormatObjectBasedOnImageType(ImageFormat))
-                Case Else
-                    _TargetImg.Save(TargetFilePath, GetFormatObjectBasedOnImageType(ImageFormat))
-            End Select
+            _TargetImg.Save(TargetFilePath, GetFormatObjectBasedOnImageType(ImageFormat))
             If Err.Number = 0 Then _LastSavedFile = TargetFilePath Else _LastSavedFile = Nothing
         Else
             _LastSavedFile = Nothing
@@ -437,16 +418,25 @@ Public Class GraphicsOperations
         Dim doResize As Boolean
 
         ' Scale the output size.
-        Dim sourceSize As New Size
-        sourceSize.Width = _TargetImg.Width
-        sourceSize.Height = _TargetImg.Height
+        Dim sourceSize As New Size(_TargetImg.Width, _TargetImg.Height)
 
-        doResize = False
         ' The first pass fits the longer side to its maximum, and enlarges small images too.
         If sourceSize.Height > sourceSize.Width Then
             ratio = MaxHeight / sourceSize.Height
-            doResize = True
         Else
+            ratio = MaxWidth / sourceSize.Width
+        End If
+
+        sourceSize.Width = sourceSize.Width * ratio
+        sourceSize.Height = sourceSize.Height * ratio
+
+        ' *** If the source is bigger on any dimension, then make it smaller - applying Aspect Ratio
+        ' The second pass shrinks again if a side still exceeds its maximum. Size holds Integers,
+        ' so each step rounds: 800x600 into 400x200 gives 400x300, then 267x200.
+        If sourceSize.Height > MaxHeight Then
+            ratio = MaxHeight / sourceSize.Height
+            doResize = True
+        ElseIf sourceSize.Width > MaxWidth Then
             ratio = MaxWidth / sourceSize.Width
             doResize = True
         End If
@@ -455,28 +445,6 @@ Public Class GraphicsOperations
             sourceSize.Width = sourceSize.Width * ratio
             sourceSize.Height = sourceSize.Height * ratio
         End If
-
-
-        ' *** If the source is bigger on any dimension, then make it smaller - applying Aspect Ratio
-        doResize = False
-        ' The second pass shrinks again if a side still exceeds its maximum. Size holds Integers,
-        ' so each step rounds: 800x600 into 400x200 gives 400x300, then 267x200.
-        If sourceSize.Height > MaxHeight Or sourceSize.Width > MaxWidth Then
-            If sourceSize.Height > MaxHeight Then
-                ratio = MaxHeight / sourceSize.Height
-                doResize = True
-            Else
-                ratio = MaxWidth / sourceSize.Width
-                doResize = True
-            End If
-        End If
-
-        If doResize Then
-            sourceSize.Width = sourceSize.Width * ratio
-            sourceSize.Height = sourceSize.Height * ratio
-        End If
-
-        doResize = False
 
         ' Without aspect ratio the passes above are discarded, and the image is stretched to
         ' exactly MaxWidth x MaxHeight.
@@ -487,7 +455,6 @@ Public Class GraphicsOperations
 
         ' Resize the output image.
         Resize(sourceSize.Width, sourceSize.Height)
-        sourceSize = Nothing
 
     End Sub
 
