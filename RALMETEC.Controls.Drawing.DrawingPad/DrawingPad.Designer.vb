@@ -1,14 +1,14 @@
 Partial Class DrawingPad
 	Inherits System.Windows.Forms.UserControl
 
-	Protected Overrides Sub Dispose(ByVal disposing As [Boolean])
+	Protected Overrides Sub Dispose(ByVal disposing As Boolean)
 		If disposing Then
 			If Not (components Is Nothing) Then
 				components.Dispose()
 			End If
 		End If
 		MyBase.Dispose(disposing)
-	End Sub 'Dispose
+	End Sub
 	Friend WithEvents picCanvas As System.Windows.Forms.PictureBox
 	Private components As System.ComponentModel.IContainer
 
@@ -36,6 +36,6 @@ Partial Class DrawingPad
 		Me.Size = New System.Drawing.Size(552, 344)
 		Me.ResumeLayout(False)
 
-	End Sub 'InitializeComponent
+	End Sub
 
 End Class

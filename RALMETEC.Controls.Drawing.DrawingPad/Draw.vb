@@ -2,7 +2,6 @@ Option Strict On
 Imports System
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
-Imports System.Security.Cryptography
 
 
 Public Interface DrawingInterface
@@ -94,7 +93,7 @@ Public Class DrawingApplication
 	Public Sub Clear(ByVal g As Graphics, ByVal Background As Color)
 		g.Clear(Background)
 	End Sub
-	Public Function IsDrawing() As [Boolean]
+	Public Function IsDrawing() As Boolean
 		' True only when the recorded button is exactly Left. Combinations such as Left plus
 		' Right do not match.
 		IsDrawing = Button = MouseButtons.Left
@@ -187,8 +186,7 @@ Public Class GraphicFunctions
 		Dim r As New Rectangle(0, 0, dX, dY)
 		imageData = editImage.LockBits(r, ImageLockMode.[WriteOnly], PixelFormat.Format8bppIndexed)
 
-		Dim iScan As New IntPtr()
-		iScan = imageData.Scan0
+		Dim iScan As IntPtr = imageData.Scan0
 		Dim ReturnPointerValue As IntPtr
 
 		' A negative stride means rows run bottom-up in memory, and this gives the lowest
@@ -206,16 +204,16 @@ Public Class GraphicFunctions
 
 		' Now since we know the total size of the image (stride x height) we can determine the  
 		' size of the array that we'll need to use to move the image into it
-		Dim vals(dY * RowSize) As [Byte]
+		Dim vals(dY * RowSize) As Byte
 
 		For Y = 0 To dY - 1
 			For X = 0 To dX - 1
 				' Row Y starts RowSize bytes after row Y - 1. With Y = 2, X = 3 and RowSize
 				' 12, the offset is 27.
-				Dim OffSet As Integer = (Y * (RowSize) + X)
+				Dim OffSet As Integer = Y * RowSize + X
 				Dim c As Color
 				c = original.GetPixel(X, Y)
-				Dim i As Double
+				Dim i As Byte
 
 				' Order matters because black must be caught first. Each pure-channel test
 				' needs the other two channels at exactly 0, so (200, 50, 0) falls through to
@@ -233,14 +231,13 @@ Public Class GraphicFunctions
 				Else
 					i = (ColorCount - 1)
 				End If
-				vals(OffSet) = CType(i, [Byte])
+				vals(OffSet) = i
 			Next X
 		Next Y
 
-		Dim w32 As New win32api()
 		' Copies dY * RowSize bytes. vals has one extra element because a VB bound is the
 		' upper index: with dY 5 and RowSize 12, 61 elements exist and 60 are copied.
-		win32api.CopyArrayTo(ReturnPointerValue, vals, dY * (RowSize))
+		win32api.CopyArrayTo(ReturnPointerValue, vals, dY * RowSize)
 		editImage.UnlockBits(imageData)
 		Return editImage
 	End Function
@@ -251,7 +248,7 @@ Public Class GraphicFunctions
 End Class
 
 Public Class win32api
-	Public Declare Auto Sub CopyArrayTo Lib "KERNEL32.DLL" Alias "RtlMoveMemory" (ByVal hpvDest As IntPtr, ByVal hpvSource() As [Byte], ByVal cbCopy As Integer)
+	Public Declare Auto Sub CopyArrayTo Lib "KERNEL32.DLL" Alias "RtlMoveMemory" (ByVal hpvDest As IntPtr, ByVal hpvSource() As Byte, ByVal cbCopy As Integer)
 	Public Sub New()
 		MyBase.New()
 	End Sub
@@ -285,7 +282,7 @@ Public MustInherit Class DrawingBase
 	Public Point1 As Point
 	Public Point2 As Point
 	Public MustOverride Sub Draw(ByVal g As Graphics)
-	Public Function CopyFrom(ByVal o As DrawingBase) As [Boolean]
+	Public Function CopyFrom(ByVal o As DrawingBase) As Boolean
 		' Pen is a reference type, so both objects share one Pen instance.
 		Pen = o.Pen
 		Point1 = o.Point1

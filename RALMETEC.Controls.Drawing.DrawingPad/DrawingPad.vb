@@ -43,7 +43,7 @@ Public Class DrawingPad
 	''' </summary>
 	Public Property PenWidth() As Single
 		Get
-			PenWidth = CType(_Pen.Width, [Single])
+			PenWidth = _Pen.Width
 		End Get
 		Set(ByVal Value As Single)
 			If Value <= 0 Then Exit Property
@@ -114,7 +114,7 @@ Public Class DrawingPad
 		MyBase.New()
 		' This call is required by the Windows Form Designer.
 		InitializeComponent()
-	End Sub 'New
+	End Sub
 
 	Public Sub ClearCanvas()
 		AllocateBitmap()
