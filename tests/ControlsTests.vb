@@ -208,7 +208,7 @@ Public Class ProxySettingsTests
                                      Assert.True(CType(Field(f, "cbUseProxy"), CheckBox).Checked)
                                      Field(f, "SettingAddress").Text = "cache.example"
                                      Field(f, "SettingPassword").Text = ""
-                                     CType(Field(f, "Button1"), Button).PerformClick()
+                                     CType(Field(f, "btnOK"), Button).PerformClick()
                                  End Sub)
         Assert.True(Result.UseProxy)
         Assert.Equal(New Uri("http://cache.example:8080/"), Result.WebProxy.Address)
@@ -219,13 +219,13 @@ Public Class ProxySettingsTests
     <Fact>
     Public Sub CancelReturnsTheGivenSettingsAndABadPortTurnsTheProxyOff()
         Dim Settings = Given()
-        Assert.Same(Settings, Edit(Settings, Sub(f) CType(Field(f, "Button2"), Button).PerformClick()))
+        Assert.Same(Settings, Edit(Settings, Sub(f) CType(Field(f, "btnCancel"), Button).PerformClick()))
         Assert.Equal("proxy.example", Settings.WebProxy.Address.Host)
         Dim Result = Edit(Given, Sub(f)
                                      Field(f, "SettingPort").Text = ""
-                                     Assert.False(Field(f, "Button1").Enabled)
+                                     Assert.False(Field(f, "btnOK").Enabled)
                                      Field(f, "SettingPort").Text = "eighty"
-                                     CType(Field(f, "Button1"), Button).PerformClick()
+                                     CType(Field(f, "btnOK"), Button).PerformClick()
                                  End Sub)
         Assert.False(Result.UseProxy)
     End Sub

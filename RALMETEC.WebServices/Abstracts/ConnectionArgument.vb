@@ -8,16 +8,12 @@ Public Class ConnectionArgument
     Public Credentials As New NetworkCredential
     Public ReadOnly Property ProxyCredentialsExist() As Boolean
         Get
-            Dim UserName, Password As String
             Try
-                UserName = Credentials.UserName
-                Password = Credentials.Password
-
                 ' Both the user name and the password must be non-Nothing. Any exception counts as
                 ' no credentials.
-                Return (Not UserName Is Nothing) And (Not Password Is Nothing)
+                Return Credentials.UserName IsNot Nothing And Credentials.Password IsNot Nothing
 
-            Catch ex As Exception
+            Catch
                 Return False
             End Try
 
@@ -25,9 +21,8 @@ Public Class ConnectionArgument
     End Property
     Public ReadOnly Property ProxySettingsExist() As Boolean
         Get
-            ' And binds tighter than Or. The result is True when a proxy is held or the port is
-            ' non-zero.
-            Return (Not _Proxy Is Nothing) Or (ProxyPort <> Nothing) And (ProxyPort <> 0)
+            ' True when a proxy is held or the port is non-zero.
+            Return _Proxy IsNot Nothing Or ProxyPort <> 0
         End Get
     End Property
     Public Property Proxy() As WebProxy
@@ -38,7 +33,7 @@ Public Class ConnectionArgument
                 ' ignored, and one read makes ProxySettingsExist True.
                 If _Proxy Is Nothing Then _Proxy = New System.Net.WebProxy(ProxyHost, ProxyPort)
 
-                If ProxyCredentialsExist = True Then
+                If ProxyCredentialsExist Then
                     ' Credentials are applied on every read, also onto an assigned proxy.
                     _Proxy.Credentials = Credentials
                 End If

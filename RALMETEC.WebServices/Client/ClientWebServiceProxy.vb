@@ -41,25 +41,23 @@ Public Class ClientWebServiceProxy
 
 
         ' A Nothing envelope throws here before any call. ClientApplication catches that.
-        If (Me.IsValid = True) And o.IsValid = True Then
-            Dim _Exception As Exception
-            Dim results() As Object
+        If Me.IsValid And o.IsValid Then
             Try
-                results = Me.Invoke("ProcessComand", New Object() {o})
+                Dim results() As Object = Me.Invoke("ProcessComand", New Object() {o})
                 o = CType(results(0), Abstracts.TransportAbstract)
-            Catch _Exception
+            Catch ex As Exception
                 ' A fresh envelope replaces the request, so its Data and SecurityKey are not
                 ' returned on failure.
                 o = New Abstracts.TransportAbstract
                 o.ConnectionStatus = Abstracts.TransportAbstract.EnumTransportStatus.ConnectionFailed
-                o.Exception = _Exception.Message
+                o.Exception = ex.Message
             End Try
             Return o
         End If
         ' Reached without any remote call when the client or the envelope fails validation.
         o = New Abstracts.TransportAbstract
         o.ConnectionStatus = Abstracts.TransportAbstract.EnumTransportStatus.ConnectionFailed
-        o.Exception = New Exception("Client not valid").Message
+        o.Exception = "Client not valid"
         Return o
 
     End Function
@@ -67,13 +65,13 @@ Public Class ClientWebServiceProxy
     ''' The async pair skips the licence, Url and envelope checks. Call failures surface as
     ''' exceptions from EndProcessComand.
     ''' </summary>
-    Public Function BeginProcessComand(ByVal oTransport As Global.RALMETEC.WebServices.Abstracts.TransportAbstract, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+    Public Function BeginProcessComand(ByVal oTransport As Abstracts.TransportAbstract, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
         Return Me.BeginInvoke("ProcessComand", New Object() {oTransport}, callback, asyncState)
     End Function
 
-    Public Function EndProcessComand(ByVal asyncResult As System.IAsyncResult) As Global.RALMETEC.WebServices.Abstracts.TransportAbstract
+    Public Function EndProcessComand(ByVal asyncResult As System.IAsyncResult) As Abstracts.TransportAbstract
         Dim results() As Object = Me.EndInvoke(asyncResult)
-        Return CType(results(0), Global.RALMETEC.WebServices.Abstracts.TransportAbstract)
+        Return CType(results(0), Abstracts.TransportAbstract)
     End Function
 End Class
 End Namespace

@@ -24,7 +24,7 @@ Public Class ClientApplication
             ' The Url is set on every call. A proxy is only set when settings exist, so a proxy
             ' from an earlier call stays on the shared client otherwise.
             _ClientProxy.Url = e.RemoteServiceURL
-            If e.ProxySettingsExist = True Then _ClientProxy.Proxy = e.Proxy
+            If e.ProxySettingsExist Then _ClientProxy.Proxy = e.Proxy
 
             ' The status is reset so a stale value from a reused envelope is not read back.
             o.ConnectionStatus = Abstracts.TransportAbstract.EnumTransportStatus.NoneSet

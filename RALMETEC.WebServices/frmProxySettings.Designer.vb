@@ -23,7 +23,7 @@ Partial Friend Class frmProxySettings
 	Private WithEvents SettingPassword As System.Windows.Forms.TextBox
 	Private WithEvents SettingAddress As System.Windows.Forms.TextBox
 	Private WithEvents lbl1 As System.Windows.Forms.Label
-	Private WithEvents Button1 As System.Windows.Forms.Button
+	Private WithEvents btnOK As System.Windows.Forms.Button
 	Private WithEvents Label1 As System.Windows.Forms.Label
 	Private WithEvents Label2 As System.Windows.Forms.Label
 	Private WithEvents Label3 As System.Windows.Forms.Label
@@ -32,27 +32,27 @@ Partial Friend Class frmProxySettings
 	Private WithEvents Credentials As System.Windows.Forms.GroupBox
 	Private WithEvents SettingDomain As System.Windows.Forms.TextBox
 	Private WithEvents Label4 As System.Windows.Forms.Label
-	Private WithEvents Button2 As System.Windows.Forms.Button
-	Private WithEvents Button3 As System.Windows.Forms.Button
+	Private WithEvents btnCancel As System.Windows.Forms.Button
+	Private WithEvents btnHelp As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents btnCopyDefaultProxy As System.Windows.Forms.Button
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
 		Me.SettingUsername = New System.Windows.Forms.TextBox()
 		Me.SettingPassword = New System.Windows.Forms.TextBox()
 		Me.lbl1 = New System.Windows.Forms.Label()
-		Me.Button1 = New System.Windows.Forms.Button()
-		Me.Button2 = New System.Windows.Forms.Button()
+		Me.btnOK = New System.Windows.Forms.Button()
+		Me.btnCancel = New System.Windows.Forms.Button()
 		Me.Label1 = New System.Windows.Forms.Label()
 		Me.Label2 = New System.Windows.Forms.Label()
 		Me.SettingAddress = New System.Windows.Forms.TextBox()
 		Me.Label3 = New System.Windows.Forms.Label()
 		Me.SettingPort = New System.Windows.Forms.TextBox()
 		Me.Credentials = New System.Windows.Forms.GroupBox()
-		Me.Button4 = New System.Windows.Forms.Button()
+		Me.btnCopyDefaultProxy = New System.Windows.Forms.Button()
 		Me.cbUseProxy = New System.Windows.Forms.CheckBox()
 		Me.SettingDomain = New System.Windows.Forms.TextBox()
 		Me.Label4 = New System.Windows.Forms.Label()
-		Me.Button3 = New System.Windows.Forms.Button()
+		Me.btnHelp = New System.Windows.Forms.Button()
 		Me.GroupBox1 = New System.Windows.Forms.GroupBox()
 		Me.Credentials.SuspendLayout()
 		Me.GroupBox1.SuspendLayout()
@@ -83,22 +83,22 @@ Partial Friend Class frmProxySettings
 		Me.lbl1.TabIndex = 2
 		Me.lbl1.Text = "Username"
 		'
-		'Button1
+		'btnOK
 		'
-		Me.Button1.Enabled = False
-		Me.Button1.Location = New System.Drawing.Point(188, 356)
-		Me.Button1.Name = "Button1"
-		Me.Button1.Size = New System.Drawing.Size(75, 24)
-		Me.Button1.TabIndex = 3
-		Me.Button1.Text = "&OK"
+		Me.btnOK.Enabled = False
+		Me.btnOK.Location = New System.Drawing.Point(188, 356)
+		Me.btnOK.Name = "btnOK"
+		Me.btnOK.Size = New System.Drawing.Size(75, 24)
+		Me.btnOK.TabIndex = 3
+		Me.btnOK.Text = "&OK"
 		'
-		'Button2
+		'btnCancel
 		'
-		Me.Button2.Location = New System.Drawing.Point(272, 356)
-		Me.Button2.Name = "Button2"
-		Me.Button2.Size = New System.Drawing.Size(75, 24)
-		Me.Button2.TabIndex = 4
-		Me.Button2.Text = "&Cancel"
+		Me.btnCancel.Location = New System.Drawing.Point(272, 356)
+		Me.btnCancel.Name = "btnCancel"
+		Me.btnCancel.Size = New System.Drawing.Size(75, 24)
+		Me.btnCancel.TabIndex = 4
+		Me.btnCancel.Text = "&Cancel"
 		'
 		'Label1
 		'
@@ -142,7 +142,7 @@ Partial Friend Class frmProxySettings
 		'
 		'Credentials
 		'
-		Me.Credentials.Controls.Add(Me.Button4)
+		Me.Credentials.Controls.Add(Me.btnCopyDefaultProxy)
 		Me.Credentials.Controls.Add(Me.cbUseProxy)
 		Me.Credentials.Controls.Add(Me.SettingAddress)
 		Me.Credentials.Controls.Add(Me.Label2)
@@ -155,13 +155,13 @@ Partial Friend Class frmProxySettings
 		Me.Credentials.TabStop = False
 		Me.Credentials.Text = "Proxy Credentials"
 		'
-		'Button4
+		'btnCopyDefaultProxy
 		'
-		Me.Button4.Location = New System.Drawing.Point(96, 128)
-		Me.Button4.Name = "Button4"
-		Me.Button4.Size = New System.Drawing.Size(228, 23)
-		Me.Button4.TabIndex = 13
-		Me.Button4.Text = "Copy proxy settings from Internet Explorer."
+		Me.btnCopyDefaultProxy.Location = New System.Drawing.Point(96, 128)
+		Me.btnCopyDefaultProxy.Name = "btnCopyDefaultProxy"
+		Me.btnCopyDefaultProxy.Size = New System.Drawing.Size(228, 23)
+		Me.btnCopyDefaultProxy.TabIndex = 13
+		Me.btnCopyDefaultProxy.Text = "Copy proxy settings from Internet Explorer."
 		'
 		'cbUseProxy
 		'
@@ -187,13 +187,13 @@ Partial Friend Class frmProxySettings
 		Me.Label4.TabIndex = 11
 		Me.Label4.Text = "Domain"
 		'
-		'Button3
+		'btnHelp
 		'
-		Me.Button3.Location = New System.Drawing.Point(12, 356)
-		Me.Button3.Name = "Button3"
-		Me.Button3.Size = New System.Drawing.Size(75, 24)
-		Me.Button3.TabIndex = 11
-		Me.Button3.Text = "Help"
+		Me.btnHelp.Location = New System.Drawing.Point(12, 356)
+		Me.btnHelp.Name = "btnHelp"
+		Me.btnHelp.Size = New System.Drawing.Size(75, 24)
+		Me.btnHelp.TabIndex = 11
+		Me.btnHelp.Text = "Help"
 		'
 		'GroupBox1
 		'
@@ -215,10 +215,10 @@ Partial Friend Class frmProxySettings
 		Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
 		Me.ClientSize = New System.Drawing.Size(354, 391)
 		Me.ControlBox = False
-		Me.Controls.Add(Me.Button3)
+		Me.Controls.Add(Me.btnHelp)
 		Me.Controls.Add(Me.Credentials)
-		Me.Controls.Add(Me.Button2)
-		Me.Controls.Add(Me.Button1)
+		Me.Controls.Add(Me.btnCancel)
+		Me.Controls.Add(Me.btnOK)
 		Me.Controls.Add(Me.GroupBox1)
 		Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
 		Me.MaximizeBox = False

@@ -85,21 +85,21 @@ Friend Class frmProxySettings
 
 	Friend SettingCanceled As Boolean
 
-	Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+	Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
 		Me.SettingCanceled = False
 		Me.Hide()
 
 	End Sub
 
-	Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+	Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
 		Me.SettingCanceled = True
 		Me.Hide()
 
 	End Sub
 
-	Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+	Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
 
         Try
             Process.Start("http://proxyhelp.example")
@@ -114,14 +114,14 @@ Friend Class frmProxySettings
 	End Sub
 
 	Private Sub ValidateProxy()
-		Me.Button1.Enabled = Not (Me.SettingAddress.Text = "") And Not (Me.SettingPort.Text = "")
+		Me.btnOK.Enabled = Me.SettingAddress.Text <> "" And Me.SettingPort.Text <> ""
 	End Sub
 
 	Private Sub SettingPort_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SettingPort.TextChanged
 		ValidateProxy()
 	End Sub
 
-	Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+	Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopyDefaultProxy.Click
 
         Try
             ' Throws when no default proxy address is configured, which lands in the message
@@ -131,7 +131,7 @@ Friend Class frmProxySettings
                 Me.SettingPort.Text = .Port
             End With
             Me.cbUseProxy.CheckState = CheckState.Checked
-        Catch ex As Exception
+        Catch
             MessageBox.Show("Could not retrieve settings from Internet Explorer. The proxy settings may be disabled or do not exist within Internet Explorer.", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
