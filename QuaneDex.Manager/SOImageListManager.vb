@@ -6,14 +6,6 @@ Public Class SOImageListManager
     Public Sub New()
 
     End Sub
-#End Region
-
-#Region "Fields"
-    Dim _ImageList As System.Windows.Forms.ImageList = New System.Windows.Forms.ImageList
-    Dim _InnerCol As New NameValueCollection
-#End Region
-
-#Region "Methods"
 
     Public Sub New(ByVal s As Size, ByVal c As ColorDepth)
         _ImageList.ImageSize = s
@@ -23,6 +15,14 @@ Public Class SOImageListManager
     Public Sub New(ByVal s As Size)
         _ImageList.ImageSize = s
     End Sub
+#End Region
+
+#Region "Fields"
+    Dim _ImageList As System.Windows.Forms.ImageList = New System.Windows.Forms.ImageList
+    Dim _InnerCol As New NameValueCollection
+#End Region
+
+#Region "Methods"
 
     Public Sub Dispose()
         Try
@@ -58,7 +58,7 @@ Public Class SOImageListManager
             ' Keys are walked in the order they were first added; an Index out of range returns
             ' Nothing.
             For Each s As String In _InnerCol.Keys
-                v = v + 1
+                v += 1
 
                 If v = Index Then
                     Return s
@@ -101,7 +101,7 @@ Public Class SOImageListManager
     ''' </summary>
     Public Sub Add(ByVal value As Icon, ByVal ImageName As String)
 
-        If Exist(ImageName) = False Then
+        If Not Exist(ImageName) Then
             Try
                 _ImageList.Images.Add(value)
 
@@ -115,14 +115,14 @@ Public Class SOImageListManager
 
     Public Function Exist(ByVal ImageName As String) As Boolean
         Try
-            Return If(_InnerCol.Item(ImageName.ToLower) = Nothing, False, True)
+            Return _InnerCol.Item(ImageName.ToLower) <> Nothing
         Catch
             Return False
         End Try
     End Function
 
     Public Sub Add(ByVal value As System.Drawing.Image, ByVal ImageName As String)
-        If Exist(ImageName) = False Then
+        If Not Exist(ImageName) Then
             Try
                 _ImageList.Images.Add(value)
 
@@ -136,7 +136,7 @@ Public Class SOImageListManager
 
 
     Public Sub Add(ByVal value As System.Drawing.Image, ByVal TransparentColor As System.Drawing.Color, ByVal ImageName As String)
-        If Exist(ImageName) = False Then
+        If Not Exist(ImageName) Then
             Try
                 _ImageList.Images.Add(value, TransparentColor)
 
@@ -168,7 +168,7 @@ Public Class SOImageListManager
     End Function
 
     Public Sub Remove(ByVal ImageName As String)
-        If Exist(ImageName) = True Then
+        If Exist(ImageName) Then
             Try
                 Dim removed As Integer = GetIndex(ImageName)
                 _ImageList.Images.RemoveAt(removed)
