@@ -6,9 +6,9 @@ namespace ObdeRio
     using System.Security;
 
     /// <summary>
-    /// TypeLibType 0x20 marks this coclass as a control. Its events come from __FenneVoControl.
+    /// FControl marks this coclass as a control. Its events come from __FenneVoControl.
     /// </summary>
-    [TypeLibType((short) 0x20), ComImport, ComSourceInterfaces("ObdeRio.__FenneVoControl\0\0"), Guid("DE8BCBFF-F6A6-43E5-8B62-391572F9C1E5"), ClassInterface((short) 0)]
+    [TypeLibType(TypeLibTypeFlags.FControl), ComImport, ComSourceInterfaces("ObdeRio.__FenneVoControl\0\0"), Guid("DE8BCBFF-F6A6-43E5-8B62-391572F9C1E5"), ClassInterface(ClassInterfaceType.None)]
     public class FenneVoControlClass : _FenneVoControl, FenneVoControl, __FenneVoControl_Event
     {
         // Methods

@@ -7,10 +7,10 @@ namespace ObdeRio
     using System.Runtime.InteropServices.CustomMarshalers;
 
     /// <summary>
-    /// TypeLibType 0x10 marks this interface hidden. The indexer has DispId 0, which makes it the
+    /// FHidden marks this interface hidden. The indexer has DispId 0, which makes it the
     /// default member, and it takes a short index.
     /// </summary>
-    [ComImport, TypeLibType((short) 0x10), Guid("FA15E161-8A92-4336-806E-FAAA7EB7BCA3")]
+    [ComImport, TypeLibType(TypeLibTypeFlags.FHidden), Guid("FA15E161-8A92-4336-806E-FAAA7EB7BCA3")]
     public interface SODocuments___v0 : IEnumerable
     {
         // Properties
@@ -48,7 +48,7 @@ namespace ObdeRio
         /// <summary>
         /// DispId -4 lets foreach walk the collection through the custom enumerator marshaler.
         /// </summary>
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), TypeLibFunc((short) 0x40), DispId(-4)] [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef=typeof(EnumeratorToEnumVariantMarshaler))]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), TypeLibFunc(TypeLibFuncFlags.FHidden), DispId(-4)] [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef=typeof(EnumeratorToEnumVariantMarshaler))]
         IEnumerator GetEnumerator();
         [DispId(0x60020007), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void Remove([In] short Index);

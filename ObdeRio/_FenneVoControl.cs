@@ -8,7 +8,7 @@ namespace ObdeRio
     /// <summary>
     /// This interface is dispatch-only, so each call goes through IDispatch by the DispId shown.
     /// </summary>
-    [ComImport, TypeLibType((short) 0x10d0), Guid("3DFF8696-A825-41B5-A54C-058824718EAA"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
+    [ComImport, TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable), Guid("3DFF8696-A825-41B5-A54C-058824718EAA"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
     public interface _FenneVoControl
     {
         [DispId(0x60020030), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]

@@ -10,7 +10,7 @@ namespace ObdeRio
     /// No InterfaceType is given, so the interface is dual by default, and its members are declared
     /// in DispId order, which is their vtable order. Its DispIds must match FenneVoBrowserClass.
     /// </summary>
-    [ComImport, TypeLibType((short) 0x10d0), Guid("47200ABD-A651-4DEC-95DE-372E4AA4A6C9")]
+    [ComImport, TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable), Guid("47200ABD-A651-4DEC-95DE-372E4AA4A6C9")]
     public interface _FenneVoBrowser
     {
         /// <summary>

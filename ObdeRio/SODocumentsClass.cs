@@ -11,7 +11,7 @@ namespace ObdeRio
     /// __SODocuments is named as the event source, so its events reach handlers through
     /// __SODocuments_Event. The double null ends the name list.
     /// </summary>
-    [Guid("8523B36B-ADB3-40F0-B86F-0AE86D90F8C2"), ComImport, ComSourceInterfaces("ObdeRio.__SODocuments\0\0"), ClassInterface((short) 0)]
+    [Guid("8523B36B-ADB3-40F0-B86F-0AE86D90F8C2"), ComImport, ComSourceInterfaces("ObdeRio.__SODocuments\0\0"), ClassInterface(ClassInterfaceType.None)]
     public class SODocumentsClass : _SODocuments, SODocuments, __SODocuments_Event, IEnumerable
     {
         // Methods
@@ -21,7 +21,7 @@ namespace ObdeRio
         /// DispId -4 is the standard new-enum id. The custom marshaler turns the COM enumerator
         /// into an IEnumerator so foreach works.
         /// </summary>
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(-4), TypeLibFunc((short) 0x40)] [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef=typeof(EnumeratorToEnumVariantMarshaler))]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(-4), TypeLibFunc(TypeLibFuncFlags.FHidden)] [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef=typeof(EnumeratorToEnumVariantMarshaler))]
         public virtual extern IEnumerator GetEnumerator();
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020004)]
         public virtual extern void NotifyParent([MarshalAs(UnmanagedType.Interface), In, Out] ref mshtml.DispHTMLDocument d, [MarshalAs(UnmanagedType.BStr), In, Out] ref string Key);

@@ -44,16 +44,16 @@ namespace ObdeRio
                 {
                     this.Init();
                 }
-                __SODocuments_SinkHelper obj2 = new __SODocuments_SinkHelper();
-                int pdwCookie = 0;
+                __SODocuments_SinkHelper helper = new __SODocuments_SinkHelper();
+                int cookie = 0;
                 // If Advise throws, the sink never reaches the list, so no entry exists without a
                 // cookie.
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
                 // Combining with null yields value itself, so each sink holds exactly one handler
                 // that remove can match by Equals.
-                obj2.m_BeforeClearDelegate = (__SODocuments_BeforeClearEventHandler) Delegate.Combine(obj2.m_BeforeClearDelegate, value);
-                this.m_aEventSinkHelpers.Add(obj2);
+                helper.m_BeforeClearDelegate = (__SODocuments_BeforeClearEventHandler) Delegate.Combine(helper.m_BeforeClearDelegate, value);
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
@@ -73,12 +73,12 @@ namespace ObdeRio
                 {
                     this.Init();
                 }
-                __SODocuments_SinkHelper obj2 = new __SODocuments_SinkHelper();
-                int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
-                obj2.m_OnDocumentActivatedDelegate = (__SODocuments_OnDocumentActivatedEventHandler) Delegate.Combine(obj2.m_OnDocumentActivatedDelegate, value);
-                this.m_aEventSinkHelpers.Add(obj2);
+                __SODocuments_SinkHelper helper = new __SODocuments_SinkHelper();
+                int cookie = 0;
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_OnDocumentActivatedDelegate = (__SODocuments_OnDocumentActivatedEventHandler) Delegate.Combine(helper.m_OnDocumentActivatedDelegate, value);
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
@@ -98,12 +98,12 @@ namespace ObdeRio
                 {
                     this.Init();
                 }
-                __SODocuments_SinkHelper obj2 = new __SODocuments_SinkHelper();
-                int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
-                obj2.m_OnRegisterDocumentCompleteDelegate = (__SODocuments_OnRegisterDocumentCompleteEventHandler) Delegate.Combine(obj2.m_OnRegisterDocumentCompleteDelegate, value);
-                this.m_aEventSinkHelpers.Add(obj2);
+                __SODocuments_SinkHelper helper = new __SODocuments_SinkHelper();
+                int cookie = 0;
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_OnRegisterDocumentCompleteDelegate = (__SODocuments_OnRegisterDocumentCompleteEventHandler) Delegate.Combine(helper.m_OnRegisterDocumentCompleteDelegate, value);
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {

@@ -9,7 +9,7 @@ namespace ObdeRio
     /// Events come from __FenneVoBrowser through __FenneVoBrowser_Event. Each DispId here must equal
     /// its counterpart in _FenneVoBrowser.
     /// </summary>
-    [ComSourceInterfaces("ObdeRio.__FenneVoBrowser\0\0"), Guid("8A9778CD-2C93-4726-B0C8-74CC607EF4C5"), ComImport, ClassInterface((short) 0)]
+    [ComSourceInterfaces("ObdeRio.__FenneVoBrowser\0\0"), Guid("8A9778CD-2C93-4726-B0C8-74CC607EF4C5"), ComImport, ClassInterface(ClassInterfaceType.None)]
     public class FenneVoBrowserClass : _FenneVoBrowser, FenneVoBrowser, __FenneVoBrowser_Event
     {
         // Methods

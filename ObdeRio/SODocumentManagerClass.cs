@@ -9,7 +9,7 @@ namespace ObdeRio
     /// This is a COM coclass wrapper. Clear is dispatched by DispId 0x60020000, which must match
     /// _SODocumentManager.
     /// </summary>
-    [ComImport, Guid("6021D97D-8B64-432E-967F-3C39461CB39A"), ClassInterface((short) 0)]
+    [ComImport, Guid("6021D97D-8B64-432E-967F-3C39461CB39A"), ClassInterface(ClassInterfaceType.None)]
     public class SODocumentManagerClass : _SODocumentManager, SODocumentManager
     {
         // Methods

@@ -4,161 +4,6 @@ namespace ObdeRio
     using System.Collections;
     using System.Runtime.InteropServices;
 
-    /// <summary>
-    /// Sink handed to the browser's connection point. One instance is created per subscription and
-    /// carries exactly one non-null delegate. ClassInterfaceType.None stops COM from generating a
-    /// class interface, so callers see only the implemented __FenneVoBrowser interface.
-    /// </summary>
-    [ClassInterface(ClassInterfaceType.None)]
-    public sealed class __FenneVoBrowser_SinkHelper : __FenneVoBrowser
-    {
-        // Methods
-        public void OnExecute(SHDocVw.OLECMDID commandGroup, SHDocVw.OLECMDEXECOPT command)
-        {
-            // Every advised helper receives every event from the connection point. Helpers
-            // subscribed to other events hold null here and must ignore the call.
-            if(m_OnExecuteDelegate != null)
-            {
-                m_OnExecuteDelegate(commandGroup, command);
-            }
-            return;
-        }
-
-        /// <summary>
-        /// The handler may set pIsBusy, and the value travels back to the COM caller. With no
-        /// handler, the caller's value is returned as it came in.
-        /// </summary>
-        public void OnIsBusyRequest(ref bool pIsBusy)
-        {
-            if(m_OnIsBusyRequestDelegate != null)
-            {
-                m_OnIsBusyRequestDelegate(ref pIsBusy);
-            }
-            return;
-        }
-
-        public void OnWriteIn(string str)
-        {
-            if(m_OnWriteInDelegate != null)
-            {
-                m_OnWriteInDelegate(str);
-            }
-            return;
-        }
-
-        public void OnCloseDocument()
-        {
-            if(m_OnCloseDocumentDelegate != null)
-            {
-                m_OnCloseDocumentDelegate();
-            }
-            return;
-        }
-
-        public void OnHome()
-        {
-            if(m_OnHomeDelegate != null)
-            {
-                m_OnHomeDelegate();
-            }
-            return;
-        }
-
-        public void OnForward()
-        {
-            if(m_OnForwardDelegate != null)
-            {
-                m_OnForwardDelegate();
-            }
-            return;
-        }
-
-        public void OnBack()
-        {
-            if(m_OnBackDelegate != null)
-            {
-                m_OnBackDelegate();
-            }
-            return;
-        }
-
-        public void OnRefresh()
-        {
-            if(m_OnRefreshDelegate != null)
-            {
-                m_OnRefreshDelegate();
-            }
-            return;
-        }
-
-        public void OnClose()
-        {
-            if(m_OnCloseDelegate != null)
-            {
-                m_OnCloseDelegate();
-            }
-            return;
-        }
-
-        public void OnStop()
-        {
-            if(m_OnStopDelegate != null)
-            {
-                m_OnStopDelegate();
-            }
-            return;
-        }
-
-        public void OnNavigate(string url)
-        {
-            if(m_OnNavigateDelegate != null)
-            {
-                m_OnNavigateDelegate(url);
-            }
-            return;
-        }
-
-
-        /// <summary>
-        /// The cookie stays 0 until the provider stores the value returned by Advise.
-        /// </summary>
-        internal __FenneVoBrowser_SinkHelper()
-        {
-            m_dwCookie = 0;
-            m_OnExecuteDelegate = null;
-            m_OnIsBusyRequestDelegate = null;
-            m_OnWriteInDelegate = null;
-            m_OnCloseDocumentDelegate = null;
-            m_OnHomeDelegate = null;
-            m_OnForwardDelegate = null;
-            m_OnBackDelegate = null;
-            m_OnRefreshDelegate = null;
-            m_OnCloseDelegate = null;
-            m_OnStopDelegate = null;
-            m_OnNavigateDelegate = null;
-        }
-
-
-        // Fields
-        public __FenneVoBrowser_OnExecuteEventHandler m_OnExecuteDelegate;
-        public __FenneVoBrowser_OnIsBusyRequestEventHandler m_OnIsBusyRequestDelegate;
-        public __FenneVoBrowser_OnWriteInEventHandler m_OnWriteInDelegate;
-        public __FenneVoBrowser_OnCloseDocumentEventHandler m_OnCloseDocumentDelegate;
-        public __FenneVoBrowser_OnHomeEventHandler m_OnHomeDelegate;
-        public __FenneVoBrowser_OnForwardEventHandler m_OnForwardDelegate;
-        public __FenneVoBrowser_OnBackEventHandler m_OnBackDelegate;
-        public __FenneVoBrowser_OnRefreshEventHandler m_OnRefreshDelegate;
-        public __FenneVoBrowser_OnCloseEventHandler m_OnCloseDelegate;
-        public __FenneVoBrowser_OnStopEventHandler m_OnStopDelegate;
-        public __FenneVoBrowser_OnNavigateEventHandler m_OnNavigateDelegate;
-        /// <summary>
-        /// Cookie from Advise, kept per helper so remove can pass it to Unadvise and disconnect
-        /// this helper alone. The fields are public so the provider can assign them after
-        /// construction.
-        /// </summary>
-        public int m_dwCookie;
-    }
-
     internal sealed partial class __FenneVoBrowser_EventProvider : __FenneVoBrowser_Event, System.IDisposable
     {
         // Methods
@@ -189,7 +34,6 @@ namespace ObdeRio
                     sinkHelper.m_OnExecuteDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
@@ -198,7 +42,7 @@ namespace ObdeRio
                     // count is read before RemoveAt, so count <= 1 below means the list has just
                     // become empty.
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         // Delegate equality compares target and method, so a new delegate built
@@ -225,7 +69,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -250,14 +93,13 @@ namespace ObdeRio
                     sinkHelper.m_OnIsBusyRequestDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnIsBusyRequestDelegate != null) && helper.m_OnIsBusyRequestDelegate.Equals(value))
@@ -274,7 +116,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -295,14 +136,13 @@ namespace ObdeRio
                     sinkHelper.m_OnWriteInDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnWriteInDelegate != null) && helper.m_OnWriteInDelegate.Equals(value))
@@ -319,7 +159,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -340,14 +179,13 @@ namespace ObdeRio
                     sinkHelper.m_OnCloseDocumentDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnCloseDocumentDelegate != null) && helper.m_OnCloseDocumentDelegate.Equals(value))
@@ -364,7 +202,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -385,14 +222,13 @@ namespace ObdeRio
                     sinkHelper.m_OnHomeDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnHomeDelegate != null) && helper.m_OnHomeDelegate.Equals(value))
@@ -409,7 +245,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -430,14 +265,13 @@ namespace ObdeRio
                     sinkHelper.m_OnForwardDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnForwardDelegate != null) && helper.m_OnForwardDelegate.Equals(value))
@@ -454,7 +288,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -475,14 +308,13 @@ namespace ObdeRio
                     sinkHelper.m_OnBackDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnBackDelegate != null) && helper.m_OnBackDelegate.Equals(value))
@@ -499,7 +331,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -520,14 +351,13 @@ namespace ObdeRio
                     sinkHelper.m_OnRefreshDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnRefreshDelegate != null) && helper.m_OnRefreshDelegate.Equals(value))
@@ -544,7 +374,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -565,14 +394,13 @@ namespace ObdeRio
                     sinkHelper.m_OnCloseDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnCloseDelegate != null) && helper.m_OnCloseDelegate.Equals(value))
@@ -589,7 +417,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -610,14 +437,13 @@ namespace ObdeRio
                     sinkHelper.m_OnStopDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnStopDelegate != null) && helper.m_OnStopDelegate.Equals(value))
@@ -634,7 +460,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -655,14 +480,13 @@ namespace ObdeRio
                     sinkHelper.m_OnNavigateDelegate = value;
                     m_aEventSinkHelpers.Add(sinkHelper);
                 }
-                return;
             }
             remove
             {
                 lock (this)
                 {
                     Int32 count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
-                    for(Int32 i = 0; i < count; i = (i + 1))
+                    for(Int32 i = 0; i < count; i++)
                     {
                         __FenneVoBrowser_SinkHelper helper = (__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[i];
                         if((helper.m_OnNavigateDelegate != null) && helper.m_OnNavigateDelegate.Equals(value))
@@ -679,7 +503,6 @@ namespace ObdeRio
                         }
                     }
                 }
-                return;
             }
         }
 
@@ -694,9 +517,8 @@ namespace ObdeRio
             UCOMIConnectionPoint ret = null;
             Guid g = new Guid(new byte[] {147,47,24,60,71,19,110,65,185,157,157,77,12,160,179,62});
             m_ConnectionPointContainer.FindConnectionPoint(ref g, out ret);
-            m_ConnectionPoint = (System.Runtime.InteropServices.UCOMIConnectionPoint)(ret);
+            m_ConnectionPoint = ret;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
-            return;
         }
 
         /// <summary>
@@ -722,5 +544,5 @@ namespace ObdeRio
         private System.Runtime.InteropServices.UCOMIConnectionPointContainer m_ConnectionPointContainer;
         private System.Collections.ArrayList m_aEventSinkHelpers;
         private System.Runtime.InteropServices.UCOMIConnectionPoint m_ConnectionPoint;
-     }
+    }
 }

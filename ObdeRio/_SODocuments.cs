@@ -12,7 +12,7 @@ namespace ObdeRio
     /// No InterfaceType is given, so the interface is dual by default. Its DispIds must match
     /// SODocumentsClass and SODocuments___v0.
     /// </summary>
-    [ComImport, TypeLibType((short) 0x10d0), Guid("04E1405B-3DB0-4C89-955C-67541F732339")]
+    [ComImport, TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable), Guid("04E1405B-3DB0-4C89-955C-67541F732339")]
     public interface _SODocuments : IEnumerable
     {
         [DispId(0x60020004)]
@@ -22,7 +22,7 @@ namespace ObdeRio
         /// <summary>
         /// DispId -4 marks the enumerator that foreach uses over the collection.
         /// </summary>
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), TypeLibFunc((short) 0x40), DispId(-4)] [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef=typeof(EnumeratorToEnumVariantMarshaler))]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), TypeLibFunc(TypeLibFuncFlags.FHidden), DispId(-4)] [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef=typeof(EnumeratorToEnumVariantMarshaler))]
         IEnumerator GetEnumerator();
         [DispId(0x60020007)]
         void Remove([In] short Index);

@@ -389,4 +389,99 @@ public delegate void __FenneVoControl_OnDocumentFocusInEventHandler();
 
 [ComVisible(false)]
 public delegate void __FenneVoControl_OnDocumentFocusoutEventHandler();
+
+/// <summary>
+/// Delegates for the other __FenneVoControl sink methods; like those above, each parameter list
+/// and its marshalling matches the sink method of the same name.
+/// </summary>
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentRegisterCompleteEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnWebBrowserGotFocusEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnNewWindowEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnWebBrowserDownloadCompleteEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentKeyPressEventHandler(
+      [In, Out] ref bool Cancel);
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentMouseDownEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentMousemoveEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentHelpEventHandler(
+      [In, Out] ref bool Cancel);
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentKeyDownEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentKeyUpEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentMouseOutEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentMouseOverEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentMouseUpEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentMouseWheelEventHandler(
+      [In, Out] ref bool Cancel);
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentPropertyChangeEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentReadyStateChangeEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentRowEnterEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentRowExitEventHandler(
+      [In, Out] ref bool Cancel);
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentRowsDeleteEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentrowsinsertedEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentselectionchangeEventHandler();
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentselectstartEventHandler(
+      [In, Out] ref bool Cancel);
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnDocumentStopEventHandler(
+      [In, Out] ref bool Cancel);
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnWebBrowserStatusTextChangeEventHandler(
+      [In, MarshalAs(UnmanagedType.BStr)] string Text);
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnWebBrowserNavigateCompleteEventHandler(
+      [In, MarshalAs(UnmanagedType.BStr)] string URL);
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnWebBrowserDocumentCompleteEventHandler(
+      [In, MarshalAs(UnmanagedType.BStr)] string URL);
+
+[ComVisible(false)]
+public delegate void __FenneVoControl_OnWebBrowserBeforeNavigateEventHandler(
+      [In, MarshalAs(UnmanagedType.BStr)] string URL, [In, Out] ref bool Cancel);
 }

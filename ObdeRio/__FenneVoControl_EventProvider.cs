@@ -30,7 +30,7 @@ namespace ObdeRio
             // before any field is assigned. The provider stays unconnected and the next add tries
             // again.
             m_ConnectionPointContainer.FindConnectionPoint(ref __FenneVoControl_Guid, out tmp);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint)tmp;
+            this.m_ConnectionPoint = tmp;
             // The list is created here rather than in the constructor, so it exists only while a
             // connection point is held.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
