@@ -3,7 +3,7 @@ namespace VSSPELL8Lib {
     /// Flag-like values: vsspellBeepAndUnderline (3) equals vsspellBeep (1) combined with
     /// vsspellUnderline (2).
     /// </summary>
-    public enum TypingErrorActionConstants : int {
+    public enum TypingErrorActionConstants {
         
         vsspellNoAction = 0,
         

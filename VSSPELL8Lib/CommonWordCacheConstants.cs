@@ -2,7 +2,7 @@ namespace VSSPELL8Lib {
     /// <summary>
     /// Selects which language's common-word cache is used, or none.
     /// </summary>
-    public enum CommonWordCacheConstants : int {
+    public enum CommonWordCacheConstants {
         
         vsspellNoCommonCache = 0,
         

@@ -2,7 +2,7 @@ namespace VSSPELL8Lib {
     /// <summary>
     /// Sets how misspelled words are underlined; vsspellULNone (0) disables the underline.
     /// </summary>
-    public enum UnderlineStyleConstants : int {
+    public enum UnderlineStyleConstants {
         
         vsspellULNone = 0,
         

@@ -38,9 +38,8 @@ namespace VSSPELL8Lib {
         public int m_dwCookie;
         
         public void TypingOK(int a, int b) {
-            if ((this.m_TypingOKDelegate != null)) {
+            if (this.m_TypingOKDelegate != null) {
                 this.m_TypingOKDelegate(a, b);
-                return;
             }
         }
         
@@ -49,9 +48,8 @@ namespace VSSPELL8Lib {
         /// the component.
         /// </summary>
         public void TypingError(int a, int b, ref short c) {
-            if ((this.m_TypingErrorDelegate != null)) {
+            if (this.m_TypingErrorDelegate != null) {
                 this.m_TypingErrorDelegate(a, b, ref c);
-                return;
             }
         }
         
@@ -60,23 +58,20 @@ namespace VSSPELL8Lib {
         /// through the ref.
         /// </summary>
         public void Checking(ref short a) {
-            if ((this.m_CheckingDelegate != null)) {
+            if (this.m_CheckingDelegate != null) {
                 this.m_CheckingDelegate(ref a);
-                return;
             }
         }
         
         public void DialogAction(ref short a) {
-            if ((this.m_DialogActionDelegate != null)) {
+            if (this.m_DialogActionDelegate != null) {
                 this.m_DialogActionDelegate(ref a);
-                return;
             }
         }
         
         public void HelpBtnClick() {
-            if ((this.m_HelpBtnClickDelegate != null)) {
+            if (this.m_HelpBtnClickDelegate != null) {
                 this.m_HelpBtnClickDelegate();
-                return;
             }
         }
         
@@ -84,16 +79,14 @@ namespace VSSPELL8Lib {
         /// Both arguments are ref, so the handler can send either value back to the caller.
         /// </summary>
         public void Suggestion(ref short a, ref short b) {
-            if ((this.m_SuggestionDelegate != null)) {
+            if (this.m_SuggestionDelegate != null) {
                 this.m_SuggestionDelegate(ref a, ref b);
-                return;
             }
         }
         
         public void OptionBtnClick() {
-            if ((this.m_OptionBtnClickDelegate != null)) {
+            if (this.m_OptionBtnClickDelegate != null) {
                 this.m_OptionBtnClickDelegate();
-                return;
             }
         }
         
@@ -101,16 +94,14 @@ namespace VSSPELL8Lib {
         /// Raised on completion; any value the handler assigns to a goes back through the ref.
         /// </summary>
         public void Complete(ref short a) {
-            if ((this.m_CompleteDelegate != null)) {
+            if (this.m_CompleteDelegate != null) {
                 this.m_CompleteDelegate(ref a);
-                return;
             }
         }
         
         public void Changed() {
-            if ((this.m_ChangedDelegate != null)) {
+            if (this.m_ChangedDelegate != null) {
                 this.m_ChangedDelegate();
-                return;
             }
         }
         
@@ -118,9 +109,8 @@ namespace VSSPELL8Lib {
         /// The handler may set a before returning, and that value goes back to the component.
         /// </summary>
         public void BadWord(ref short a) {
-            if ((this.m_BadWordDelegate != null)) {
+            if (this.m_BadWordDelegate != null) {
                 this.m_BadWordDelegate(ref a);
-                return;
             }
         }
         
@@ -129,17 +119,6 @@ namespace VSSPELL8Lib {
         /// and the cookie starts at zero.
         /// </summary>
         internal _IVSSpellEvents_SinkHelper() {
-            this.m_dwCookie = 0;
-            this.m_TypingOKDelegate = null;
-            this.m_TypingErrorDelegate = null;
-            this.m_CheckingDelegate = null;
-            this.m_DialogActionDelegate = null;
-            this.m_HelpBtnClickDelegate = null;
-            this.m_SuggestionDelegate = null;
-            this.m_OptionBtnClickDelegate = null;
-            this.m_CompleteDelegate = null;
-            this.m_ChangedDelegate = null;
-            this.m_BadWordDelegate = null;
         }
     }
 }

@@ -12,7 +12,7 @@ namespace VSSPELL8Lib {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("VSSPELL8Lib._IVSSpellEvents\0\0")]
     [System.Runtime.InteropServices.GuidAttribute("D171451B-94CB-4952-98E9-77D25F23F10D")]
-    public partial class VSSpellClass : IVSSpell, VSSpell, _IVSSpellEvents_Event {
+    public class VSSpellClass : IVSSpell, VSSpell, _IVSSpellEvents_Event {
         
         /// <summary>
         /// Declarations must match IVSSpell exactly in DispId and signature, because the runtime

@@ -7,7 +7,7 @@ namespace VSSPELL8Lib
 	/// <summary>
 	/// _IVSSpellEvents Interface
 	/// </summary>
-	[TypeLibType(4096), GuidAttribute("ED3312CC-FA7A-496A-9AEA-8733C9558910"), ComImport, InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
+	[TypeLibType(TypeLibTypeFlags.FDispatchable), GuidAttribute("ED3312CC-FA7A-496A-9AEA-8733C9558910"), ComImport, InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 	public interface _IVSSpellEvents
 	{
 		/// <summary>
