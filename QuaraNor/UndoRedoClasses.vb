@@ -15,7 +15,7 @@ Public Class UndoRedoUnit ' Generic UndoRedo Class Unit
 
     Public Function UsesFriendlyNames() As Boolean
         ' An empty title still counts as a friendly name; only Nothing turns it off.
-        Return Not (_FriendlyTitle Is Nothing)
+        Return _FriendlyTitle IsNot Nothing
     End Function
 
     Public Property FriendlyTitle() As String
@@ -35,7 +35,7 @@ Public Class UndoRedoUnit ' Generic UndoRedo Class Unit
         Set(ByVal value As String)
             ' Stored lower case so that RemoveHistoryByMasterKey, which lower-cases its
             ' argument, matches regardless of the caller's casing.
-            If Not (value Is Nothing) Then value = value.ToLower
+            If value IsNot Nothing Then value = value.ToLower
             _MasterKey = value
         End Set
     End Property
@@ -130,9 +130,6 @@ Public Class UndoRedoUnit ' Generic UndoRedo Class Unit
 
     End Sub
 End Class
-#Region "Errors and Monitoring"
-
-#End Region
 
 ''' <summary>
 ''' Keeps two stacks of UndoRedoUnit, undo and redo, and asks the host to restore states through
@@ -144,34 +141,33 @@ Public Class QuaraNorApplication
     Dim m_UndoCol As New Collection
     Dim m_RedoCol As New Collection
 
-    Dim iProtected As Boolean = False
+    Dim HistoryProtected As Boolean = False
     Dim Locked As Boolean = False
     Const URGroupMarker = "10369lpg"
-    Dim LastKey As String = ""
 
     Public Function IsGroupMarker(ByVal o As UndoRedoUnit) As Boolean
         Try
-            Return (o.Commandkey = URGroupMarker)
+            Return o.Commandkey = URGroupMarker
         Catch
             Return False
         End Try
     End Function
 
-    Private Sub ProtectHsitory()
-        iProtected = True
+    Private Sub ProtectHistory()
+        HistoryProtected = True
     End Sub
 
-    Private Sub UnProtectHsitory()
-        iProtected = False
+    Private Sub UnProtectHistory()
+        HistoryProtected = False
     End Sub
 
 
     Public Function IsProcessing() As Boolean
-        Return (iProtected)
+        Return HistoryProtected
     End Function
 
     Public Function IsLocked() As Boolean
-        Return (Locked)
+        Return Locked
     End Function
 
     Public Sub LockHistory()
@@ -200,8 +196,6 @@ Public Class QuaraNorApplication
             End If
         Next
 
-
-        o = Nothing
         FireActionStateSupport()
     End Sub
 
@@ -249,7 +243,7 @@ Public Class QuaraNorApplication
     Public Sub Add(ByVal o As UndoRedoUnit)
         ' While an undo or redo is replaying, units that the host adds from its handlers are
         ' ignored, so restoring a state does not record new history.
-        If iProtected Or Locked Then Exit Sub
+        If HistoryProtected Or Locked Then Exit Sub
         Try
             RaiseEvent BeforeAdd(o)
         Catch
@@ -307,15 +301,15 @@ Public Class QuaraNorApplication
     ' When undo and redo process... they remove them from one list and add it to the next.
     Private Sub ProcessUndo(Optional ByRef LastMasterKey As String = "")
         On Error Resume Next
-        Dim WasProtected As Boolean = iProtected
-        ProtectHsitory()
+        Dim WasProtected As Boolean = HistoryProtected
+        ProtectHistory()
         Dim o As UndoRedoUnit
 
         o = CType(m_UndoCol.Item(GetNextUndoIndex), UndoRedoUnit)
-        If Not (o Is Nothing) Then
+        If o IsNot Nothing Then
             ' The same instance moves to the redo stack, so it carries the ReturnMode set
             ' below.
-            m_RedoCol.Add(m_UndoCol.Item(GetNextUndoIndex))
+            m_RedoCol.Add(o)
             m_UndoCol.Remove(GetNextUndoIndex)
             ' Markers only bound groups; the host is never asked to restore a state for them.
             If o.Commandkey <> URGroupMarker Then
@@ -325,18 +319,18 @@ Public Class QuaraNorApplication
             LastMasterKey = o.MasterKey
         End If
         ' Undo and Redo keep the history protected until their own handlers have run.
-        If Not WasProtected Then UnProtectHsitory()
+        If Not WasProtected Then UnProtectHistory()
     End Sub
 
     Private Sub ProcessRedo(Optional ByRef LastMasterKey As String = "")
         On Error Resume Next
-        Dim WasProtected As Boolean = iProtected
-        ProtectHsitory()
+        Dim WasProtected As Boolean = HistoryProtected
+        ProtectHistory()
         Dim o As UndoRedoUnit
         o = CType(m_RedoCol.Item(GetNextRedoIndex), UndoRedoUnit)
 
-        If Not (o Is Nothing) Then
-            m_UndoCol.Add(m_RedoCol.Item(GetNextRedoIndex))
+        If o IsNot Nothing Then
+            m_UndoCol.Add(o)
             m_RedoCol.Remove(GetNextRedoIndex)
             If o.Commandkey <> URGroupMarker Then
                 o.ReturnMode = UndoRedoUnit.StateMode.RedoMode
@@ -345,7 +339,7 @@ Public Class QuaraNorApplication
             LastMasterKey = o.MasterKey
         End If
         ' Undo and Redo keep the history protected until their own handlers have run.
-        If Not WasProtected Then UnProtectHsitory()
+        If Not WasProtected Then UnProtectHistory()
     End Sub
 
 #End Region
@@ -356,7 +350,7 @@ Public Class QuaraNorApplication
     Public Sub Undo()
         On Error Resume Next
         ' Add is also ignored while the handlers called from here run.
-        ProtectHsitory()
+        ProtectHistory()
 
         ' When we do an undo...
         ' we are state-full... if it is a group, we must find the last item in the group and undo everything until
@@ -367,21 +361,21 @@ Public Class QuaraNorApplication
         RaiseEvent BeforeUndo()
         Dim GroupKey As String
         Dim GroupMarkerEncountered As Boolean
-        Dim o As New UndoRedoUnit
+        Dim o As UndoRedoUnit
         Dim LastMasterKey As String
 
         If m_UndoCol.Count > 0 Then
             o = CType(m_UndoCol.Item(GetNextUndoIndex), UndoRedoUnit)
-            If Not (o Is Nothing) Then
+            If o IsNot Nothing Then
                 If o.Commandkey = URGroupMarker Then
-                    GroupKey = CType(o.GroupKey, String)
+                    GroupKey = o.GroupKey
                     ' True only for the first pass, so the opening marker itself does not end
                     ' the loop. With undo stack M(g), A, B, M(g), four units are popped: M, B,
                     ' A, M. The host is asked to undo B, then A.
                     GroupMarkerEncountered = True
                     While m_UndoCol.Count <> 0
                         o = GetNextUndoItem()
-                        If (o Is Nothing) Then Exit While
+                        If o Is Nothing Then Exit While
                         ProcessUndo(LastMasterKey)
                         ' If no later marker has the same key, the loop drains the whole undo
                         ' stack.
@@ -394,14 +388,12 @@ Public Class QuaraNorApplication
                     ProcessUndo(LastMasterKey)
                 End If
             End If
-            o = Nothing
-
         End If
         ' For a group this is the MasterKey of the last marker popped, which InsertGroupMarker
         ' leaves unset.
         RaiseEvent AfterUndo(LastMasterKey)
         FireActionStateSupport()
-        UnProtectHsitory()
+        UnProtectHistory()
     End Sub
 
     Private Sub NotifyFriendlyTitles()
@@ -423,14 +415,14 @@ Public Class QuaraNorApplication
     Public Event AfterRedo(ByVal MasterKey As String)
     Public Sub Redo()
         On Error Resume Next
-        ProtectHsitory()
+        ProtectHistory()
 
         RaiseEvent BeforeRedo()
 
         Dim GroupKey As String
         Dim GroupMarkerEncountered As Boolean
         Dim LastMasterKey As String
-        Dim o As New UndoRedoUnit
+        Dim o As UndoRedoUnit
 
         ' When we do a redo...
         ' we are state-full... if it is a group, we must find the last item in the group and redo everything until
@@ -439,15 +431,15 @@ Public Class QuaraNorApplication
         ' the goal of redo is to fire the Redo Event.
         If m_RedoCol.Count > 0 Then
             o = CType(m_RedoCol.Item(GetNextRedoIndex), UndoRedoUnit)
-            If Not (o Is Nothing) Then
+            If o IsNot Nothing Then
                 If o.Commandkey = URGroupMarker Then
-                    GroupKey = CType(o.GroupKey, String)
+                    GroupKey = o.GroupKey
                     ' Undo pushed the group onto the redo stack in reverse, so redo replays M,
                     ' A, B, M in the original order.
                     GroupMarkerEncountered = True
                     While m_RedoCol.Count <> 0
                         o = GetNextRedoItem()
-                        If (o Is Nothing) Then Exit While
+                        If o Is Nothing Then Exit While
                         ProcessRedo(LastMasterKey)
                         If o.Commandkey = URGroupMarker And o.GroupKey = GroupKey And Not GroupMarkerEncountered Then
                             Exit While
@@ -461,8 +453,7 @@ Public Class QuaraNorApplication
         End If
         RaiseEvent AfterRedo(LastMasterKey)
         FireActionStateSupport()
-        LastMasterKey = ""
-        UnProtectHsitory()
+        UnProtectHistory()
     End Sub
 
     Public Sub FireUndoRedoStateEvents()
@@ -509,9 +500,8 @@ Public Class QuaraNorApplication
 
         ' Clear also drops the lock and any protection, so recording starts again even if it
         ' was locked.
-        UnProtectHsitory()
+        UnProtectHistory()
         Locked = False
-        LastKey = ""
         m_UndoCol = New Collection
         m_RedoCol = New Collection
         FireActionStateSupport()
