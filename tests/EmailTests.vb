@@ -19,7 +19,7 @@ Public Class EmailTests
         Server.Dispose()
     End Sub
 
-    Private Sub Mail_BeforeEmailSend(ByVal ToEmail As String, ByVal ByvalFromEmail As String, ByRef CancelDelivery As Boolean) Handles Mail.BeforeEmailSend
+    Private Sub Mail_BeforeEmailSend(ByVal ToEmail As String, ByVal FromEmail As String, ByRef CancelDelivery As Boolean) Handles Mail.BeforeEmailSend
         CancelDelivery = (ToEmail = CancelFor)
     End Sub
 

@@ -11,30 +11,30 @@ Public Class HTMLOperations
     ''' Month items show the name and carry the month number. The day and year lists show Key and
     ''' carry Value. Days always run to 31.
     ''' </summary>
-    Public Sub BuildDateDropDown(ByVal webCrtlMonth As Web.UI.WebControls.DropDownList, ByVal webCrtlDay As Web.UI.WebControls.DropDownList, ByVal webCrtlYear As Web.UI.WebControls.DropDownList, ByVal TargetDisplayDate As Date, Optional ByVal UseTargetDate As Boolean = True, Optional ByVal MonthStyle As DateOperations.MonthStyle = DateOperations.MonthStyle.MonthShortName, Optional ByVal YearStyle As DateOperations.YearStyle = DateOperations.YearStyle.YearLong)
+    Public Sub BuildDateDropDown(ByVal webCtrlMonth As Web.UI.WebControls.DropDownList, ByVal webCtrlDay As Web.UI.WebControls.DropDownList, ByVal webCtrlYear As Web.UI.WebControls.DropDownList, ByVal TargetDisplayDate As Date, Optional ByVal UseTargetDate As Boolean = True, Optional ByVal MonthStyle As DateOperations.MonthStyle = DateOperations.MonthStyle.MonthShortName, Optional ByVal YearStyle As DateOperations.YearStyle = DateOperations.YearStyle.YearLong)
         Dim DateLib As New DateOperations
-        webCrtlMonth.Items.Clear()
-        webCrtlDay.Items.Clear()
-        webCrtlYear.Items.Clear()
-        webCrtlMonth.DataSource = DateLib.BuildDateMonthsInYearList(MonthStyle)
-        webCrtlMonth.DataTextField = "Value"
-        webCrtlMonth.DataValueField = "Key"
-        webCrtlMonth.DataBind()
+        webCtrlMonth.Items.Clear()
+        webCtrlDay.Items.Clear()
+        webCtrlYear.Items.Clear()
+        webCtrlMonth.DataSource = DateLib.BuildDateMonthsInYearList(MonthStyle)
+        webCtrlMonth.DataTextField = "Value"
+        webCtrlMonth.DataValueField = "Key"
+        webCtrlMonth.DataBind()
 
-        webCrtlDay.DataSource = DateLib.BuildDateDaysInMonthList(31)
-        webCrtlDay.DataTextField = "Key"
-        webCrtlDay.DataValueField = "Value"
-        webCrtlDay.DataBind()
+        webCtrlDay.DataSource = DateLib.BuildDateDaysInMonthList(31)
+        webCtrlDay.DataTextField = "Key"
+        webCtrlDay.DataValueField = "Value"
+        webCtrlDay.DataBind()
 
 
         If UseTargetDate Then
-            webCrtlYear.DataSource = DateLib.BuildDateYearsList(CDate(TargetDisplayDate), 5)
+            webCtrlYear.DataSource = DateLib.BuildDateYearsList(TargetDisplayDate, 5)
         Else
-            webCrtlYear.DataSource = DateLib.BuildDateYearsList(CDate(Now), 5)
+            webCtrlYear.DataSource = DateLib.BuildDateYearsList(Now, 5)
         End If
-        webCrtlYear.DataTextField = "Key"
-        webCrtlYear.DataValueField = "Value"
-        webCrtlYear.DataBind()
+        webCtrlYear.DataTextField = "Key"
+        webCtrlYear.DataValueField = "Value"
+        webCtrlYear.DataBind()
 
 
 
@@ -42,16 +42,16 @@ Public Class HTMLOperations
         ' swallowed error simply leaves that list unselected.
         If UseTargetDate Then
             Try
-                webCrtlMonth.Items.FindByValue(CDate(TargetDisplayDate).Month.ToString).Selected = True
+                webCtrlMonth.Items.FindByValue(TargetDisplayDate.Month.ToString).Selected = True
             Catch
             End Try
             Try
-                webCrtlDay.Items.FindByValue(CDate(TargetDisplayDate).Day.ToString).Selected = True
+                webCtrlDay.Items.FindByValue(TargetDisplayDate.Day.ToString).Selected = True
             Catch
 
             End Try
             Try
-                webCrtlYear.Items.FindByValue(CDate(TargetDisplayDate).Year.ToString).Selected = True
+                webCtrlYear.Items.FindByValue(TargetDisplayDate.Year.ToString).Selected = True
             Catch
             End Try
         End If
@@ -98,11 +98,11 @@ Public Class HTMLOperations
         Dim EndPos As Integer = 0
 
         Try
-            StartPos = EntireHTMLPage.IndexOf(">", EntireHTMLPage.ToUpper.IndexOf(("<body").ToUpper)) + 1
+            StartPos = EntireHTMLPage.IndexOf(">", EntireHTMLPage.ToUpper.IndexOf("<BODY")) + 1
         Catch
         End Try
         Try
-            EndPos = EntireHTMLPage.ToUpper.IndexOf(("</body").ToUpper)
+            EndPos = EntireHTMLPage.ToUpper.IndexOf("</BODY")
         Catch
         End Try
         Dim strBodyHTML As String

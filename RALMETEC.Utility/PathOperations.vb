@@ -17,19 +17,19 @@ Public Class PathOperations
     ''' </summary>
     Function GetParentFolderPath(ByVal Path As String) As String
 
-        Dim strStringPosition As String
+        Dim iPosition As Integer
         Try
             If Path.EndsWith("\") Or Path.EndsWith("/") Then
                 ' The sum works only when the path uses one kind of separator: the other kind's -1
                 ' cancels the +1, leaving the index of the last separator.
-                strStringPosition = CType(Path.LastIndexOf("\") + Path.LastIndexOf("/") + 1, String)
-                Path = Path.Substring(0, CInt(strStringPosition))
+                iPosition = Path.LastIndexOf("\") + Path.LastIndexOf("/") + 1
+                Path = Path.Substring(0, iPosition)
             End If
         Catch
         End Try
 
-        strStringPosition = CType(Path.LastIndexOf("\") + Path.LastIndexOf("/") + 1, String)
-        Path = Path.Substring(0, CInt(strStringPosition))
+        iPosition = Path.LastIndexOf("\") + Path.LastIndexOf("/") + 1
+        Path = Path.Substring(0, iPosition)
 
         Return Path
 
@@ -42,18 +42,18 @@ Public Class PathOperations
     ''' </summary>
     Function GetFolderNameFromPath(ByVal Path As String) As String
 
-        Dim strStringPosition As String, strFileName As String
+        Dim iPosition As Integer, strFileName As String
         Try
             If Path.EndsWith("\") Or Path.EndsWith("/") Then
-                strStringPosition = CType(Path.LastIndexOf("\") + Path.LastIndexOf("/") + 1, String)
-                Path = Path.Substring(0, CInt(strStringPosition))
+                iPosition = Path.LastIndexOf("\") + Path.LastIndexOf("/") + 1
+                Path = Path.Substring(0, iPosition)
             End If
         Catch
         End Try
 
         Try
-            strStringPosition = CType(Path.LastIndexOf("\") + Path.LastIndexOf("/") + 1, String)
-            strFileName = Path.Substring(CDbl(strStringPosition) + 1)
+            iPosition = Path.LastIndexOf("\") + Path.LastIndexOf("/") + 1
+            strFileName = Path.Substring(iPosition + 1)
         Catch
             strFileName = ""
         End Try
@@ -112,8 +112,7 @@ Public Class PathOperations
     End Function
     Public Function GetProtocolAndHostFromURL(ByVal URL As String) As String
 
-        Dim strProuctol As String = GetProtocolURL(URL)
-        Return strProuctol & "://" & GetHostFromURL(URL)
+        Return GetProtocolURL(URL) & "://" & GetHostFromURL(URL)
 
     End Function
     Public Function GetHostFromURL(ByVal URL As String) As String
@@ -245,8 +244,8 @@ Public Class PathOperations
     ''' <summary>
     ''' "/app" and "/x.aspx" give "/app/x.aspx". The return type is Object.
     ''' </summary>
-    Public Function VirtualPartialToRealVirtual(ByVal VirutualPathFromWebRoot As String)
-        Return String.Concat(VirtualApplicationPath, VirutualPathFromWebRoot).Replace("//", "/")
+    Public Function VirtualPartialToRealVirtual(ByVal VirtualPathFromWebRoot As String)
+        Return String.Concat(VirtualApplicationPath, VirtualPathFromWebRoot).Replace("//", "/")
     End Function
     Public Function PhysicalPathToUrl(ByVal PathAndFileName As String, Optional ByVal ReturnRootVirtualPath As Boolean = False) As String
 
@@ -271,13 +270,13 @@ Public Class PathOperations
     ''' </summary>
     Public Function VirtualURLtoRelativeURL(ByVal TargetVirtualPath As String) As String
 
-        Dim strPagePath As String, i As Integer, iFolderHiarachy As Integer, strPath As String, strURL As String
+        Dim strPagePath As String, i As Integer, iFolderHierarchy As Integer, strPath As String, strURL As String
 
         strPagePath = GetThisPageVirtualPath()
-        iFolderHiarachy = strPagePath.Split("/").Length - 2
-        If iFolderHiarachy > 0 Then
+        iFolderHierarchy = strPagePath.Split("/").Length - 2
+        If iFolderHierarchy > 0 Then
 
-            For i = 1 To iFolderHiarachy
+            For i = 1 To iFolderHierarchy
                 strPath = strPath & "../"
             Next i
 
@@ -349,10 +348,10 @@ Public Class PathOperations
                 48 To 57, _
                 65 To 90, _
                 97 To 122 ' allow number and letters
-                    Temp = Chr(Asc(Mid(TextInput, i, 1)))
+                    Temp = Mid(TextInput, i, 1)
                 Case 95, 46
-                    Temp = Chr(Asc(Mid(TextInput, i, 1)))
-                Case 32, 160, 95
+                    Temp = Mid(TextInput, i, 1)
+                Case 32, 160
                     Temp = "_"
                 Case Else
                     Temp = "x"

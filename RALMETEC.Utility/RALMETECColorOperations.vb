@@ -23,13 +23,13 @@ Public Class RALMETECColorOperations
         Dim r1, g1, b1, r2, g2, b2, Incr As Integer
         Dim r, g, b As Integer
 
-        r1 = CInt(oColor1.R.ToString)
-        g1 = CInt(oColor1.G.ToString)
-        b1 = CInt(oColor1.B.ToString)
+        r1 = oColor1.R
+        g1 = oColor1.G
+        b1 = oColor1.B
 
-        r2 = CInt(oColor2.R.ToString)
-        g2 = CInt(oColor2.G.ToString)
-        b2 = CInt(oColor2.B.ToString)
+        r2 = oColor2.R
+        g2 = oColor2.G
+        b2 = oColor2.B
 
         If Percentage > 100 Then Percentage = 99
         If Percentage < 0 Then Percentage = 1
@@ -66,9 +66,9 @@ Public Class RALMETECColorOperations
     Public Function AdjustBrightness(ByVal oColor As System.Drawing.Color, ByVal AdjustmentIncrement As Integer) As System.Drawing.Color
         Dim r1, g1, b1 As Integer
 
-        r1 = CInt(oColor.R.ToString)
-        g1 = CInt(oColor.G.ToString)
-        b1 = CInt(oColor.B.ToString)
+        r1 = oColor.R
+        g1 = oColor.G
+        b1 = oColor.B
 
         r1 = r1 + AdjustmentIncrement
         b1 = b1 + AdjustmentIncrement

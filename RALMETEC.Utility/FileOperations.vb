@@ -16,7 +16,7 @@ Public Class FileOperations
     Public Event BeforeFileMove(ByVal SourcePath As String, ByVal TargetPath As String, ByRef Cancel As Boolean)
     Public Event AfterFileMove(ByVal SourcePath As String, ByVal TargetPath As String)
     Public Event BeforeFileRename(ByVal FilePath As String, ByVal TargetPath As String, ByRef Cancel As Boolean)
-    Public Event AfteFileRename(ByVal FolderPath As String, ByVal TargetPath As String)
+    Public Event AfterFileRename(ByVal FolderPath As String, ByVal TargetPath As String)
     Public Event BeforeFileDelete(ByVal FilePath As String, ByRef Cancel As Boolean)
     Public Event AfterFileDelete(ByVal FilePath As String)
     Public Event BeforeFolderContentsDelete(ByVal FilePath As String, ByRef Cancel As Boolean)
@@ -222,9 +222,7 @@ Public Class FileOperations
 
         Dim pOpt As New PathOperations
         f = pOpt.GetPathOnly(SourceFile)
-
-        Dim FileOpt As New PathOperations
-        FileNameOnly = FileOpt.GetFileNameFromPath(SourceFile)
+        FileNameOnly = pOpt.GetFileNameFromPath(SourceFile)
 
         Try
             BackupFiles = Directory.GetFiles(f, FileNameOnly & ".bk*")
@@ -303,7 +301,7 @@ Public Class FileOperations
 
         Dim FileName As String
         Dim Extention As String
-        Dim FwdSlashLoc As String
+        Dim FwdSlashLoc As Integer
         Dim strTempName As String
         Dim IsUnique As Boolean
         Dim i As Integer ' the loop iteration
@@ -316,7 +314,7 @@ Public Class FileOperations
         ' figure out the file's name without extension and extension
         ' separate the file name and create a UniqueName consisting of file name an underscore and the iteration of the loop.
         ' A name without a dot has no extension.
-        FileName = Left(strTempName, IIf(InStrRev(strTempName, ".") > 0, InStrRev(strTempName, ".") - 1, Len(strTempName)))
+        FileName = Left(strTempName, If(InStrRev(strTempName, ".") > 0, InStrRev(strTempName, ".") - 1, Len(strTempName)))
         ' separate the extension
         Extention = Mid(strTempName, Len(FileName) + 1)
 
@@ -328,10 +326,10 @@ Public Class FileOperations
         ' find a file name for saving the new file
         IsUnique = False
 
-        While IsUnique = False
+        While Not IsUnique
             i = i + 1
             strTempName = TargetFolder & FileName & "_" & CStr(i) & Extention
-            If FileExist(strTempName) = False Then
+            If Not FileExist(strTempName) Then
                 ' copy the file from the SourceFileFolder to the new FileFolder
                 CopyFile(SourceFileFolder, strTempName)
                 Exit While
@@ -344,7 +342,7 @@ Public Class FileOperations
 
     Public Function GetFileInfo(ByVal Path As String) As System.IO.FileInfo
         Try
-            Return (New System.IO.FileInfo(Path))
+            Return New System.IO.FileInfo(Path)
         Catch
         End Try
     End Function
@@ -372,7 +370,7 @@ Public Class FileOperations
         Try
             Return (System.IO.Directory.GetFiles(FolderPath, SearchPattern).Length > 0)
         Catch
-            Return (False)
+            Return False
         End Try
     End Function
     ' Will return if the file exists or not
@@ -485,8 +483,7 @@ Public Class FileOperations
 
         Dim Filesinfolder() As String = Directory.GetFiles(SourcePath, SearchPattern)
         For Each strFile In Filesinfolder
-            tarFilePath = TargetPath
-            tarFilePath = FileOpt.EnsureValidFolderPath(tarFilePath, False) & FileOpt.GetFileNameFromPath(strFile)
+            tarFilePath = FileOpt.EnsureValidFolderPath(TargetPath, False) & FileOpt.GetFileNameFromPath(strFile)
             CopyFile(strFile, tarFilePath)
         Next
     End Sub
@@ -498,7 +495,7 @@ Public Class FileOperations
         If Not Cancel Then
             Try
                 File.Move(SourceFile, TargetFile)
-            Catch ex As Exception
+            Catch
             End Try
             RaiseEvent AfterFileMove(SourceFile, TargetFile)
         End If
@@ -558,7 +555,6 @@ Public Class FileOperations
         Dim binForm As New BinaryFormatter()
         Dim ReadStream As Stream = File.Open(Path, FileMode.Open)
         Dim o As Object
-        binForm = New BinaryFormatter()
         Try
             o = binForm.Deserialize(ReadStream)
             ReadStream.Close()

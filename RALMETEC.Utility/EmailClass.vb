@@ -26,7 +26,7 @@ Public Class EmailClass
     ''' A handler can set CancelDelivery to True to stop the send, which leaves EmailStatus at
     ''' NotSet. The event is raised only while FireEvents is True.
     ''' </summary>
-    Public Event BeforeEmailSend(ByVal ToEmail As String, ByVal ByvalFromEmail As String, ByRef CancelDelivery As Boolean)
+    Public Event BeforeEmailSend(ByVal ToEmail As String, ByVal FromEmail As String, ByRef CancelDelivery As Boolean)
     Private mvarSMTPServer As String
     Private _EmailStatus As EnumEmailStatus = EnumEmailStatus.NotSet
     ''' <summary>
@@ -75,8 +75,7 @@ Public Class EmailClass
         Attachments.Add(oAttachment)
     End Sub
     Public Sub AddAttachment(ByVal FileName As String)
-        Dim oAttach As New System.Web.Mail.MailAttachment(FileName, MailEncoding.Base64)
-        AddAttachment(oAttach)
+        AddAttachment(New System.Web.Mail.MailAttachment(FileName, MailEncoding.Base64))
     End Sub
     ''' <summary>
     ''' Returns Nothing when there are no attachments.
@@ -163,16 +162,9 @@ Public Class EmailClass
                 ' if any email were specified on the BCC LIST: then send it one by one
                 If Bcc <> vbNullString Then
                     Dim str As String
-                    Dim ArrStr() As String
-                    'break string
-                    Try
-                        ' Bcc addresses are separated by semicolons. Empty entries are skipped
-                        ' below.
-                        ArrStr = Bcc.Split(";")
-                    Catch
-                        GoTo ExitSendASPMail4
-
-                    End Try
+                    ' Bcc addresses are separated by semicolons. Empty entries are skipped
+                    ' below.
+                    Dim ArrStr() As String = Bcc.Split(";")
 
                     For Each str In ArrStr
                         If str <> vbNullString Then
@@ -192,19 +184,17 @@ Public Class EmailClass
 
         End Select
 
-
-ExitSendASPMail4:
     End Sub
     ''' <summary>
     ''' Sends To and Cc through the COM mailer. An address equal to From is not added as a
     ''' recipient; instead it triggers a separate copy to the sender.
     ''' </summary>
     Private Sub SendASPMail4()
-        Dim SendIndividually As Boolean
+        Dim CancelDelivery As Boolean
         Dim str As String
         Dim ArrStr() As String
         Dim oObject As Object
-        Dim ToBook As Boolean
+        Dim HasRecipients As Boolean
         Dim SendCopyToSender As Boolean
 
 
@@ -253,15 +243,16 @@ ExitSendASPMail4:
 
         If Cc <> vbNullString Then
             ArrStr = Cc.Split(";")
-            ' Each address has its own Try, so one rejected address does not stop the rest. ToBook
-            ' records that at least one recipient was added. Without it, SendMail is not called.
+            ' Each address has its own Try, so one rejected address does not stop the rest.
+            ' HasRecipients records that at least one recipient was added. Without it, SendMail is
+            ' not called.
             For Each str In ArrStr
                 Try
                     If From = str.Trim Then
                         SendCopyToSender = True
                     Else
                         oObject.AddRecipient(str.Trim, str.Trim)
-                        ToBook = True
+                        HasRecipients = True
                     End If
                 Catch
                 End Try
@@ -276,7 +267,7 @@ ExitSendASPMail4:
 
                     Else
                         oObject.AddRecipient(str.Trim, str.Trim)
-                        ToBook = True
+                        HasRecipients = True
                     End If
                 Catch
                 End Try
@@ -302,19 +293,19 @@ ExitSendASPMail4:
             .FromAddress = From
             .Subject = Subject
         End With
-        SendIndividually = False
+        CancelDelivery = False
         ' Reached only when To or Cc is set. A Bcc-only message is marked Failed here and is then
         ' sent by the Bcc loop in Send.
         If Cc <> vbNullString Or [To] <> vbNullString Then
             ' The event receives the To list, or the Cc list when To is empty.
             If [To] = vbNullString Then
-                FireBeforeEmailSend(Cc, From, SendIndividually)
+                FireBeforeEmailSend(Cc, From, CancelDelivery)
             Else
-                FireBeforeEmailSend([To], From, SendIndividually)
+                FireBeforeEmailSend([To], From, CancelDelivery)
             End If
-            If SendIndividually = False Then
+            If Not CancelDelivery Then
                 Try
-                    If ToBook = True Then
+                    If HasRecipients Then
 
                         If oObject.SendMail() Then
                             _EmailStatus = EmailClass.EnumEmailStatus.Success
@@ -328,9 +319,9 @@ ExitSendASPMail4:
                     ' all four are restored. The re-entry sees From as "MySelf." plus the address
                     ' and To as the address. Because these differ, it does not recurse again. The
                     ' re-entry also overwrites EmailStatus.
-                    If SendCopyToSender = True Then
-                        Dim NewMessage As New System.Web.Mail.MailMessage
-                        With NewMessage
+                    If SendCopyToSender Then
+                        Dim SavedAddresses As New System.Web.Mail.MailMessage
+                        With SavedAddresses
                             .To = Me.To
                             .From = From
                             .Cc = Cc
@@ -346,10 +337,10 @@ ExitSendASPMail4:
                             Send()
                         Catch
                         End Try
-                        [To] = NewMessage.To
-                        From = NewMessage.From
-                        Cc = NewMessage.Cc
-                        Bcc = NewMessage.Bcc
+                        [To] = SavedAddresses.To
+                        From = SavedAddresses.From
+                        Cc = SavedAddresses.Cc
+                        Bcc = SavedAddresses.Bcc
 
                     End If
 
@@ -373,7 +364,7 @@ ExitSendASPMail4:
     End Sub
     Private Sub SendCDO()
         Dim CDO As System.Web.Mail.MailMessage
-        Dim SendIndividually As Boolean
+        Dim CancelDelivery As Boolean
 
         CDO = New System.Web.Mail.MailMessage
         _EmailStatus = EnumEmailStatus.NotSet
@@ -384,7 +375,6 @@ ExitSendASPMail4:
             .BodyEncoding = BodyEncoding
             .BodyFormat = BodyFormat
             .Cc = Cc
-            .BodyEncoding = BodyEncoding
             .From = From
             .Priority = Priority
             .Subject = Subject
@@ -395,11 +385,11 @@ ExitSendASPMail4:
         End With
         ' SmtpMail.SmtpServer is shared, so this setting applies to every send in the process.
         System.Web.Mail.SmtpMail.SmtpServer = mvarSMTPServer
-        SendIndividually = False
+        CancelDelivery = False
         ' Without a server or any address, nothing is sent and EmailStatus stays NotSet.
         If mvarSMTPServer <> vbNullString And (Cc <> vbNullString Or Bcc <> vbNullString Or [To] <> vbNullString) Then
-            FireBeforeEmailSend([To], From, SendIndividually)
-            If SendIndividually = False Then
+            FireBeforeEmailSend([To], From, CancelDelivery)
+            If Not CancelDelivery Then
                 Try
                     SmtpMail.Send(CDO)
                     _EmailStatus = EmailClass.EnumEmailStatus.Success
@@ -415,7 +405,7 @@ ExitSendASPMail4:
         End If
     End Sub
     Private Sub FireBeforeEmailSend(ByVal ToEmail As String, ByVal FromEmail As String, ByRef CancelDelivery As Boolean)
-        If _FireEvents = True Then
+        If _FireEvents Then
             RaiseEvent BeforeEmailSend(ToEmail, FromEmail, CancelDelivery)
         End If
     End Sub

@@ -41,14 +41,9 @@ ByVal hiddenFieldInitialValue As String)
         Return oHTW
     End Function
     Public Function HtmlTextWriterToString(ByVal Output As HtmlTextWriter) As String
-        Dim oSB As New StringBuilder()
-        Dim oSW As New StringWriter(oSB)
-
         ' This works only when the inner writer is a StringWriter, as with writers from
         ' CreateNewHtmlTextWriter. Any other writer throws InvalidCastException.
-        oSW = CType(Output.InnerWriter, StringWriter)
-
-        Return oSW.ToString
+        Return CType(Output.InnerWriter, StringWriter).ToString
     End Function
     Public Function ControlToHTML(ByVal oControl As Control) As String
         Dim oSB As New StringBuilder()

@@ -107,22 +107,22 @@ Public Class DateOperations
     ''' <summary>
     ''' NoneSet or an unknown value returns the default Date. iToday ignores the pivot date.
     ''' </summary>
-    Public Function GetStartEndDateBasedOnViewStyle(ByVal sPivotDate As Date, ByVal ViewStyle As DateRangeScopeEnum, ByVal ReturnStartDate As Boolean) As Date
+    Public Function GetStartEndDateBasedOnViewStyle(ByVal PivotDate As Date, ByVal ViewStyle As DateRangeScopeEnum, ByVal ReturnStartDate As Boolean) As Date
         Select Case ViewStyle
 
             Case DateRangeScopeEnum.iToday
                 Return GetFirstLastMinuteofTheDay(Today(), ReturnStartDate)
             Case DateRangeScopeEnum.iDay
 
-                Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnStartDate)
+                Return GetFirstLastMinuteofTheDay(PivotDate, ReturnStartDate)
             Case DateRangeScopeEnum.iWeek
 
-                Return GetFirstLastDayofTheWeek(sPivotDate, ReturnStartDate)
+                Return GetFirstLastDayofTheWeek(PivotDate, ReturnStartDate)
             Case DateRangeScopeEnum.iMonth
-                Return GetFirstLastDayofTheMonth(sPivotDate, ReturnStartDate)
+                Return GetFirstLastDayofTheMonth(PivotDate, ReturnStartDate)
             Case DateRangeScopeEnum.iYear
 
-                Return GetFirstLastDayofTheYear(sPivotDate, ReturnStartDate)
+                Return GetFirstLastDayofTheYear(PivotDate, ReturnStartDate)
 
         End Select
 
@@ -132,15 +132,15 @@ Public Class DateOperations
     ''' Bounds are 12:01 AM and 11:59 PM, not midnight, so times in the first and last minute fall
     ''' outside the range. The short date string round trip drops the time.
     ''' </summary>
-    Public Function GetFirstLastMinuteofTheDay(ByVal sPivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
-        sPivotDate = CDate(sPivotDate.ToShortDateString)
+    Public Function GetFirstLastMinuteofTheDay(ByVal PivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
+        PivotDate = PivotDate.Date
 
-        If ReturnFirstHourMinute = True Then
+        If ReturnFirstHourMinute Then
 
-            Return CDate(FormatDateTime(CDate(CDate(sPivotDate) & " 12:01:00 AM"), DateFormat.GeneralDate))
+            Return CDate(PivotDate & " 12:01:00 AM")
         Else
 
-            Return CDate(FormatDateTime(CDate(CDate(sPivotDate) & " 11:59:00 PM"), DateFormat.GeneralDate))
+            Return CDate(PivotDate & " 11:59:00 PM")
 
         End If
 
@@ -149,42 +149,42 @@ Public Class DateOperations
     ''' The week runs Monday to Sunday. For example, a Wednesday (Weekday 3, counted from Monday)
     ''' steps back 2 days to Monday, and the end is that Monday plus one week less a day.
     ''' </summary>
-    Public Function GetFirstLastDayofTheWeek(ByVal sPivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
+    Public Function GetFirstLastDayofTheWeek(ByVal PivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
         Dim iDay As Integer
-        iDay = Weekday(sPivotDate, FirstDayOfWeek.Monday) - 1
-        sPivotDate = DateAdd("d", -iDay, sPivotDate)
-        If ReturnFirstHourMinute = True Then
+        iDay = Weekday(PivotDate, FirstDayOfWeek.Monday) - 1
+        PivotDate = DateAdd("d", -iDay, PivotDate)
+        If ReturnFirstHourMinute Then
 
-            Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnFirstHourMinute)
+            Return GetFirstLastMinuteofTheDay(PivotDate, ReturnFirstHourMinute)
 
         Else
-            sPivotDate = DateAdd("ww", 1, sPivotDate)
-            sPivotDate = DateAdd("d", -1, sPivotDate)
-            Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnFirstHourMinute)
+            PivotDate = DateAdd("ww", 1, PivotDate)
+            PivotDate = DateAdd("d", -1, PivotDate)
+            Return GetFirstLastMinuteofTheDay(PivotDate, ReturnFirstHourMinute)
 
         End If
     End Function
 
-    Public Function GetFirstLastDayofTheYear(ByVal sPivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
-        If ReturnFirstHourMinute = True Then
-            sPivotDate = CDate("1/1/" & sPivotDate.Year)
-            Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnFirstHourMinute)
+    Public Function GetFirstLastDayofTheYear(ByVal PivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
+        If ReturnFirstHourMinute Then
+            PivotDate = New Date(PivotDate.Year, 1, 1)
+            Return GetFirstLastMinuteofTheDay(PivotDate, ReturnFirstHourMinute)
         Else
-            sPivotDate = New Date(sPivotDate.Year, 12, 31)
-            Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnFirstHourMinute)
+            PivotDate = New Date(PivotDate.Year, 12, 31)
+            Return GetFirstLastMinuteofTheDay(PivotDate, ReturnFirstHourMinute)
         End If
     End Function
     ''' <summary>
     ''' End of month is the first of the next month less one day, e.g. February 2024 gives the 29th.
     ''' </summary>
-    Public Function GetFirstLastDayofTheMonth(ByVal sPivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
-        sPivotDate = New Date(Year(sPivotDate), Month(sPivotDate), 1)
-        If ReturnFirstHourMinute = True Then
-            Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnFirstHourMinute)
+    Public Function GetFirstLastDayofTheMonth(ByVal PivotDate As Date, ByVal ReturnFirstHourMinute As Boolean) As Date
+        PivotDate = New Date(Year(PivotDate), Month(PivotDate), 1)
+        If ReturnFirstHourMinute Then
+            Return GetFirstLastMinuteofTheDay(PivotDate, ReturnFirstHourMinute)
         Else
-            sPivotDate = DateAdd("m", 1, sPivotDate)
-            sPivotDate = DateAdd("d", -1, sPivotDate)
-            Return GetFirstLastMinuteofTheDay(sPivotDate, ReturnFirstHourMinute)
+            PivotDate = DateAdd("m", 1, PivotDate)
+            PivotDate = DateAdd("d", -1, PivotDate)
+            Return GetFirstLastMinuteofTheDay(PivotDate, ReturnFirstHourMinute)
         End If
 
     End Function
