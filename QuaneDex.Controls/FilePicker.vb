@@ -46,13 +46,13 @@ Public Class FilePicker
         End Get
         Set(ByVal Value As Boolean)
             _ShowBrowseInternet = Value
-            Me.ButtonLocateURL.Visible = Value
+            Me.btnLocateURL.Visible = Value
         End Set
     End Property
 
     Private _ShowBrowseInternet As Boolean = True
 
-    Private _SBLFILESKEY As Object = "_@#!!!!"
+    Private _BrowseTabKey As Object = "_@#!!!!"
 
     <CategoryAttribute("FilePicker"), _
     BrowsableAttribute(True)> Public Property ShowBrowseLocalFiles() As Boolean
@@ -164,7 +164,7 @@ Public Class FilePicker
         End Try
 
         Try
-            'loop thru each diredtory:
+            'loop thru each directory:
             For Each dir As String In Directory.GetDirectories(RootFolder)
 
                 For Each wildcard As String In wildcards
@@ -194,12 +194,12 @@ Public Class FilePicker
             ' The Browse tab is always added after every folder tab.
             If Me.ShowBrowseLocalFiles Then
                 tPage = New TabPage
-                tPage.Tag = _SBLFILESKEY
+                tPage.Tag = _BrowseTabKey
                 tPage.Text = "Browse..."
 
                 Me.TabControl1.TabPages.Add(tPage)
             End If
-        Catch ex As Exception
+        Catch
 
         End Try
 
@@ -218,8 +218,6 @@ Public Class FilePicker
         i = ic.ToBitmap
         ic.Dispose()
         Me.ImageList32.Images.Add(i)
-
-        ic.Dispose()
 
         ' Both image lists get exactly one image per key, so the index stored here is valid
         ' for ImageList32 too. After a third icon is added, the stored value is "2".
@@ -258,9 +256,7 @@ Public Class FilePicker
         Dim lsi As New ListViewItem.ListViewSubItem
         lsi.Text = f.LastWriteTime
         s.SubItems.Add(lsi)
-        If s.SubItems.Count > 0 Then
-            ListView1.Items.Add(s)
-        End If
+        ListView1.Items.Add(s)
     End Sub
 
     Private Sub CloseImageImageList(ByRef IL As System.Windows.Forms.ImageList)
@@ -304,7 +300,7 @@ Public Class FilePicker
 
         Dim File As String
         ' RootFolder always ends in "\", so "C:\root\" & "Docs" gives "C:\root\Docs".
-        Dim FulllFolder As String = RootFolder & Folder
+        Dim FullFolder As String = RootFolder & Folder
 
         Me.ListView1.Items.Clear()
 
@@ -318,7 +314,7 @@ Public Class FilePicker
         For Each filterPattern As String In aFilters
             Try
 
-                For Each File In Directory.GetFiles(FulllFolder, filterPattern)
+                For Each File In Directory.GetFiles(FullFolder, filterPattern)
 
                     AddFile(File)
 
@@ -346,7 +342,7 @@ Public Class FilePicker
             Else
                 BuildFiles(CStr(TabControl1.SelectedTab.Tag))
             End If
-        Catch ex As Exception
+        Catch
 
         End Try
 
@@ -364,7 +360,7 @@ Public Class FilePicker
             ' Option Strict Off makes this a late-bound value comparison of the tags, not a
             ' reference check. A subfolder whose name equals the key would be treated as the
             ' Browse tab.
-            Dim b As Boolean = Not (Tag = _SBLFILESKEY)
+            Dim b As Boolean = Not (Tag = _BrowseTabKey)
 
             Me.ListView1.Visible = b
             Me.GroupBox1.Visible = Not b
@@ -405,9 +401,7 @@ Public Class FilePicker
 
         ' A title of "All files" with filter "*.doc;*.txt" gives "All files
         ' (*.doc;*.txt)|*.doc;*.txt".
-        Dim s As String = Me.FilterTitle & " (" & Me.Filter & ")|" & Me.Filter
-
-        Return s
+        Return Me.FilterTitle & " (" & Me.Filter & ")|" & Me.Filter
     End Function
 
     Public Sub BrowseForFile()
@@ -429,7 +423,7 @@ Public Class FilePicker
         End If
     End Sub
 
-    Private Sub FilePicker_Load(ByVal z As Object, ByVal e As System.EventArgs) _
+    Private Sub FilePicker_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles MyBase.Load
         Me.ListView1.Columns.Add("Filename", 200, HorizontalAlignment.Center)
         Me.ListView1.Columns.Add("Last Modified", 70, HorizontalAlignment.Center)
@@ -467,18 +461,18 @@ Public Class FilePicker
     End Property
 
     Private Sub TabControl1_SelectedIndexChanged( _
-        ByVal z As Object, _
+        ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         Try
             ShowControlsPerTab()
             ' The Browse tab shows the panel only, and the file list is left as it was.
-            If TabControl1.SelectedTab.Tag = _SBLFILESKEY Then
+            If TabControl1.SelectedTab.Tag = _BrowseTabKey Then
                 Exit Sub
             End If
 
             BuildFiles(CStr(Me.TabControl1.SelectedTab.Tag))
 
-        Catch ex As Exception
+        Catch
 
         End Try
 
@@ -521,13 +515,13 @@ Public Class FilePicker
                 End With
             Catch
             End Try
-        Catch ex As Exception
+        Catch
 
         End Try
     End Sub
 
     Private Sub TabControl1_Resize( _
-        ByVal z As Object, _
+        ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles TabControl1.Resize
         ResizeControls()
     End Sub
@@ -542,7 +536,7 @@ Public Class FilePicker
         End Try
     End Function
 
-    Private Sub ListView1_SelectedIndexChanged(ByVal z As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
+    Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
 
         Try
             ' A deselection gives Nothing here, and raises AfterNoFileSelected.
@@ -552,10 +546,10 @@ Public Class FilePicker
         End Try
     End Sub
 
-    Private Sub TabControl1_TabIndexChanged(ByVal z As Object, ByVal e As System.EventArgs) Handles TabControl1.TabIndexChanged
-        Me.ListView1.Visible = Not (Me.TabControl1.Tag = _SBLFILESKEY)
-        Me.GroupBox1.Visible = (Me.TabControl1.Tag = _SBLFILESKEY)
-        If Me.TabControl1.Tag <> _SBLFILESKEY Then
+    Private Sub TabControl1_TabIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.TabIndexChanged
+        Me.ListView1.Visible = Not (Me.TabControl1.Tag = _BrowseTabKey)
+        Me.GroupBox1.Visible = (Me.TabControl1.Tag = _BrowseTabKey)
+        If Me.TabControl1.Tag <> _BrowseTabKey Then
             UpdateFilelist()
             SelectNoFile()
         End If
@@ -563,7 +557,7 @@ Public Class FilePicker
 
 
     ' Layout comes again once the tab control has placed its pages, whose Top is 0 before that.
-    Private Sub TabControl1_SizeChanged(ByVal z As Object, ByVal e As System.EventArgs) Handles TabControl1.SizeChanged, TabControl1.Layout
+    Private Sub TabControl1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SizeChanged, TabControl1.Layout
         ResizeControls()
     End Sub
 
@@ -587,7 +581,7 @@ Public Class FilePicker
 
 
     Private Sub btnLocateFile_Click( _
-        ByVal z As Object, _
+        ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles btnLocateFile.Click
         With OpenFileDialog1
             ' A typed name for a file that does not exist yet is accepted here, unlike in
@@ -639,11 +633,11 @@ Public Class FilePicker
         End Try
     End Sub
 
-    Private Sub ButtonLocateURL_Click(ByVal z As Object, ByVal e As System.EventArgs) Handles ButtonLocateURL.Click
+    Private Sub ButtonLocateURL_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLocateURL.Click
         Dim s As String = InputBox("Enter Internet Form", "Web Form", "http://")
         ' InputBox returns "" on cancel, which also equals Nothing, so both cancelling and
         ' leaving the default text are ignored.
-        If Not (s = "http://") And Not (s = Nothing) Then
+        If s <> "http://" And s <> Nothing Then
             SetBrowsePanel(s)
             SelectFile(s)
         End If

@@ -10,26 +10,26 @@ Public Class FilePickerUITypeEditor
     End Function
 
     Public Overrides Function EditValue(ByVal c As System.ComponentModel.ITypeDescriptorContext, ByVal p As System.IServiceProvider, ByVal value As Object) As Object
-        Dim osets As New FolderBrowserDialog()
+        Dim Dialog As New FolderBrowserDialog()
         Dim setting As String
         Try
             ' A value that cannot convert to a string is ignored, so the dialog opens with no
             ' preselected path.
-            osets.SelectedPath = CStr(value)
+            Dialog.SelectedPath = CStr(value)
         Catch
         End Try
 
         Try
-            osets.RootFolder = Environment.SpecialFolder.Desktop
+            Dialog.RootFolder = Environment.SpecialFolder.Desktop
         Catch
         End Try
         Try
-            osets.ShowNewFolderButton = True
+            Dialog.ShowNewFolderButton = True
         Catch
         End Try
-        Dim dlgr As DialogResult = osets.ShowDialog
-        setting = osets.SelectedPath
-        osets.Dispose()
+        Dim dlgr As DialogResult = Dialog.ShowDialog
+        setting = Dialog.SelectedPath
+        Dialog.Dispose()
         If dlgr = DialogResult.OK Then
             Return setting
         Else

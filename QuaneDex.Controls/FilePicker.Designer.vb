@@ -25,7 +25,7 @@ Partial Class FilePicker
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents lblFilePath As System.Windows.Forms.Label
     Friend WithEvents lblFileTitle As System.Windows.Forms.Label
-    Friend WithEvents ButtonLocateURL As System.Windows.Forms.Button
+    Friend WithEvents btnLocateURL As System.Windows.Forms.Button
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -45,7 +45,7 @@ Partial Class FilePicker
         Me.FilePicture = New System.Windows.Forms.PictureBox()
         Me.btnLocateFile = New System.Windows.Forms.Button()
         Me.lblFilePath = New System.Windows.Forms.Label()
-        Me.ButtonLocateURL = New System.Windows.Forms.Button()
+        Me.btnLocateURL = New System.Windows.Forms.Button()
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         Me.GroupBox1.SuspendLayout()
         Me.PanelLocalBrowser.SuspendLayout()
@@ -102,7 +102,7 @@ Partial Class FilePicker
         Me.PanelLocalBrowser.Controls.Add(Me.FilePicture)
         Me.PanelLocalBrowser.Controls.Add(Me.btnLocateFile)
         Me.PanelLocalBrowser.Controls.Add(Me.lblFilePath)
-        Me.PanelLocalBrowser.Controls.Add(Me.ButtonLocateURL)
+        Me.PanelLocalBrowser.Controls.Add(Me.btnLocateURL)
         Me.PanelLocalBrowser.Dock = System.Windows.Forms.DockStyle.Top
         Me.PanelLocalBrowser.DockPadding.All = 25
         Me.PanelLocalBrowser.Location = New System.Drawing.Point(3, 16)
@@ -145,14 +145,14 @@ Partial Class FilePicker
         Me.lblFilePath.TabIndex = 2
         Me.lblFilePath.Visible = False
         '
-        'ButtonLocateURL
+        'btnLocateURL
         '
-        Me.ButtonLocateURL.BackColor = System.Drawing.SystemColors.Control
-        Me.ButtonLocateURL.Location = New System.Drawing.Point(8, 120)
-        Me.ButtonLocateURL.Name = "ButtonLocateURL"
-        Me.ButtonLocateURL.Size = New System.Drawing.Size(112, 28)
-        Me.ButtonLocateURL.TabIndex = 0
-        Me.ButtonLocateURL.Text = "Internet"
+        Me.btnLocateURL.BackColor = System.Drawing.SystemColors.Control
+        Me.btnLocateURL.Location = New System.Drawing.Point(8, 120)
+        Me.btnLocateURL.Name = "btnLocateURL"
+        Me.btnLocateURL.Size = New System.Drawing.Size(112, 28)
+        Me.btnLocateURL.TabIndex = 0
+        Me.btnLocateURL.Text = "Internet"
         '
         'OpenFileDialog1
         '
