@@ -64,7 +64,7 @@ namespace AxVSSPELL8Lib
                     throw new AxHost.InvalidActiveXStateException("DialogFont",AxHost.ActiveXInvokeKind.PropertyGet);
                 // The control hands back an OLE IFontDisp, which AxHost converts to a
                 // System.Drawing.Font here; the setter converts the other way.
-                return (System.Drawing.Font)GetFontFromIFont(ocx.DialogFont);
+                return GetFontFromIFont(ocx.DialogFont);
             }
             set
             {

@@ -94,15 +94,4 @@ namespace AxVSSPELL8Lib {
             problem = e.problem;
         }
     }
-    /// <summary>
-    /// These delegates give the signatures for the parent's events; each event object is created
-    /// fresh per callback.
-    /// </summary>
-    public delegate void _IVSSpellEvents_TypingOKEventHandler(object sender, _IVSSpellEvents_TypingOKEvent e);
-    public delegate void _IVSSpellEvents_TypingErrorEventHandler(object sender, _IVSSpellEvents_TypingErrorEvent e);
-    public delegate void _IVSSpellEvents_CheckingEventHandler(object sender, _IVSSpellEvents_CheckingEvent e);
-    public delegate void _IVSSpellEvents_DialogActionEventHandler(object sender, _IVSSpellEvents_DialogActionEvent e);
-    public delegate void _IVSSpellEvents_SuggestionEventHandler(object sender, _IVSSpellEvents_SuggestionEvent e);
-    public delegate void _IVSSpellEvents_CompleteEventHandler(object sender, _IVSSpellEvents_CompleteEvent e);
-    public delegate void _IVSSpellEvents_BadWordEventHandler(object sender, _IVSSpellEvents_BadWordEvent e);
 }
