@@ -180,7 +180,7 @@ Public Class LinkLibraryTests
     Public Sub ASavedLibraryReopensWithItsSubjectSelectionAndSort()
         AddLink("Beta", "http://example.org/b")
         AddLink("Alpha", "http://example.org/a")
-        Addin.TextBox1.Text = "Reading"
+        Addin.txtSubject.Text = "Reading"
         Raise(List, "OnColumnClick", New ColumnClickEventArgs(0))
         SelectOnly(1)
         Toolbar(Addin.btnOpen)
@@ -191,7 +191,7 @@ Public Class LinkLibraryTests
         Reopened.OpenFile(Path)
         Assert.Equal(Saved, Reopened.SaveData.GetXml)
         Dim Other As QuaneDex.Addins.SOLinkLibrary = CType(Reopened.Addin, QuaneDex.Addins.SOLinkLibrary)
-        Assert.Equal("Reading", Other.TextBox1.Text)
+        Assert.Equal("Reading", Other.txtSubject.Text)
         Assert.Equal(List.Items(1).Text, Other.ListView1.SelectedItems(0).Text)
         Assert.Equal(List.Items(1).Tag, Other.ListView1.SelectedItems(0).Tag)
         Reopened.Close()

@@ -63,9 +63,9 @@ Public Class RiskAssessmentTests
         Assert.False(CBool(Item(0)("Expanded")))
         DoubleClick(Workspace, 300, 110)
         Assert.False(CBool(Item(1)("Expanded")))
-        Addin.MenuExapndAll.PerformClick()
+        Addin.MenuExpandAll.PerformClick()
         Assert.True(Rows(Host, "RiskItem").Cast(Of DataRow).All(Function(r) CBool(r("Expanded"))))
-        Addin.MenuCollaspeAll.PerformClick()
+        Addin.MenuCollapseAll.PerformClick()
         Assert.False(Rows(Host, "RiskGroup").Cast(Of DataRow).Any(Function(r) CBool(r("Expanded"))))
     End Sub
 
@@ -143,7 +143,7 @@ Public Class RiskAssessmentTests
     Public Sub AFileThatIsNotADocumentIsReportedAndTheOpenDocumentStays()
         Dim Path As String = IO.Path.GetTempFileName
         Host.SaveFile(Path)
-        Addin.TextBox1.Text = "Plant"
+        Addin.txtSubject.Text = "Plant"
         Dim NotADocument As String = IO.Path.GetTempFileName
         IO.File.WriteAllText(NotADocument, "plain text")
         Dim Message As String = Nothing
@@ -159,7 +159,7 @@ Public Class RiskAssessmentTests
 
     <Fact>
     Public Sub ASavedAssessmentReopensTheSame()
-        Addin.TextBox1.Text = "Plant"
+        Addin.txtSubject.Text = "Plant"
         Drag(Workspace, 141, 76, 161, 76)
         Click(Workspace, 44, 117)
         Dim Path As String = IO.Path.GetTempFileName
@@ -238,11 +238,11 @@ Public Class RiskAssessmentTests
 
     <Fact>
     Public Sub TypedOrDroppedTextBecomesTheSubject()
-        Addin.TextBox1.Text = "Plant"
+        Addin.txtSubject.Text = "Plant"
         Assert.StartsWith("Plant - ", Title)
         Dim Dropped As String = "Warehouse " & New String("x"c, 190)
         Dim Data As New DataObject(DataFormats.Text, Dropped)
-        Raise(Addin.TextBox1, "OnDragDrop", New DragEventArgs(Data, 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
+        Raise(Addin.txtSubject, "OnDragDrop", New DragEventArgs(Data, 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
         Assert.StartsWith(Dropped.Substring(0, 75) & " - ", Title)
         Assert.Equal(Dropped.Substring(0, 75), Rows(Host, "Subject")(0)("Subject"))
     End Sub

@@ -37,12 +37,12 @@ Public Class RiskGroup
 
     ''' <summary>
     ''' Adds only each entry's own Height, unlike the override below, which adds each entry's total
-    ''' height. When IncludeCollasped is set, the entries count even while the group is collapsed.
+    ''' height. When IncludeCollapsed is set, the entries count even while the group is collapsed.
     ''' </summary>
-    Friend Overloads Function GetTotalHeight(ByVal IncludeCollasped As Boolean) As Integer
+    Friend Overloads Function GetTotalHeight(ByVal IncludeCollapsed As Boolean) As Integer
         Dim i As RiskItem
         CurrentHeight = Height()
-        If Expanded Or IncludeCollasped Then
+        If Expanded Or IncludeCollapsed Then
             For Each i In Items
                 CurrentHeight = CurrentHeight + i.Height
             Next
@@ -174,7 +174,7 @@ Public Class RiskGroup
 
     End Sub
     Dim CanReDrawSubItems As Boolean = True
-    Friend Overrides Sub Draw(ByVal e As RenderArgment)
+    Friend Overrides Sub Draw(ByVal e As RenderArgument)
 
         Dim i As RiskItem
         e.ParentBounds = GetNextDrawBounds(e.ParentBounds)
@@ -194,7 +194,7 @@ Public Class RiskGroup
 
         End If
 
-        If Expanded And e.DrawMode = RenderArgment.EnumRedrawMode.Full Then
+        If Expanded And e.DrawMode = RenderArgument.EnumRedrawMode.Full Then
             For Each i In Items
                 i.Draw(e)
             Next
@@ -314,11 +314,11 @@ Public Class RiskGroup
 
     End Function
 
-    Friend Overrides Sub CollaspeAll()
+    Friend Overrides Sub CollapseAll()
         Expanded = False
         Dim r As RiskItem
         For Each r In Items
-            r.CollaspeAll()
+            r.CollapseAll()
         Next
 
     End Sub

@@ -235,7 +235,7 @@ Public Class SOMediaItems : Implements IEnumerable
             Else
                 ToHTMLDisplay = ToHTMLDisplay + " <TD NOWRAP valign='top'><FONT FACE='Arial' SIZE='2'>[ _ ]</FONT></TD>"
             End If
-            ToHTMLDisplay = ToHTMLDisplay + " <TD valign='top'><FONT FACE='Arial' SIZE='2'><A HREF='" & Web.HttpUtility.HtmlEncode(o.MediaLocation) & "'>" & Web.HttpUtility.HtmlEncode(o.GetShortnedTitle) & "</A></FONT></TD>"
+            ToHTMLDisplay = ToHTMLDisplay + " <TD valign='top'><FONT FACE='Arial' SIZE='2'><A HREF='" & Web.HttpUtility.HtmlEncode(o.MediaLocation) & "'>" & Web.HttpUtility.HtmlEncode(o.GetShortenedTitle) & "</A></FONT></TD>"
             ToHTMLDisplay = ToHTMLDisplay + "  <TD valign='top'><FONT FACE='Arial' SIZE='2'  >" & Web.HttpUtility.HtmlEncode(o.Memo) & "</FONT></TD>"
             ToHTMLDisplay = ToHTMLDisplay + "  <TD valign='top'><FONT FACE='Arial' SIZE='2' NOWRAP>" & Web.HttpUtility.HtmlEncode(o.Category) & "</FONT></TD>"
             ToHTMLDisplay = ToHTMLDisplay + "  <TD valign='top'><FONT FACE='Arial' SIZE='2' NOWRAP>" & o.Modified & "</FONT></TD>"
@@ -296,16 +296,16 @@ Friend Class SOMediaItem
     End Property
 
     Dim _Title As String = "New Item"
-    Friend Function GetShortnedTitle() As String
+    Friend Function GetShortenedTitle() As String
         Try
             ' An 80-character title becomes its first 75 characters plus "...", 78 in all.
             If Title.Length > 75 Then
-                GetShortnedTitle = Title.Substring(0, 75) & "..."
+                GetShortenedTitle = Title.Substring(0, 75) & "..."
             Else
-                GetShortnedTitle = Title
+                GetShortenedTitle = Title
             End If
         Catch
-            GetShortnedTitle = Title
+            GetShortenedTitle = Title
         End Try
     End Function
     Friend Property Title() As String

@@ -17,7 +17,7 @@ Partial Public NotInheritable Class SORiskAssessment
         AddIn.ReportProgress(0)
         ' Setting the text raises TextChanged, which writes the same value back to _App.Subject
         ' and updates the title.
-        Me.TextBox1.Text = _App.Subject
+        Me.txtSubject.Text = _App.Subject
         _App.UpdateTitle()
         ' This resets the wait cursor and status text set in DataLoadRequest.
         Cursor.Current = Cursors.Default
@@ -60,7 +60,7 @@ Partial Public NotInheritable Class SORiskAssessment
         ' An entry keyed "Subject" makes the spell checker work on the subject box directly. Other
         ' entries are copied into the hidden txtSpellCheck and written back in AfterChange.
         If mGroup.Key = "Subject" Then
-            AddIn.SpellCheck.AddControl(TextBox1)
+            AddIn.SpellCheck.AddControl(txtSubject)
         Else
             mGroup.ScrollIntoView()
             mGroup.Selected = True
@@ -154,14 +154,14 @@ Partial Public NotInheritable Class SORiskAssessment
     ' This event can be used to set addin focus when the user selects the addin.
     ' Some thing like SetAddinFocus() can be custed in the event
     ' Generally when the user selects the addinn the application level focus is fired which can be used if need be.
-    Private Sub SORIskAssessment_Addin_AfterAddinGotFocus() Handles MyBase.Addin_AfterAddinGotFocus
+    Private Sub SORiskAssessment_Addin_AfterAddinGotFocus() Handles MyBase.Addin_AfterAddinGotFocus
         _App.HandleFocus()
     End Sub
 
     ' This event will be fired each time a predefined toolbar item is clicked.
     ' Predefined toolbar items consist of common toolbar items such as save,
     ' print, undo etc.
-    Private Sub SORIskAssessment_Addin_OptionCommandRequest(ByVal t As SOAddInExtensionBase.SOAppOptionsCommandEnum) Handles MyBase.Addin_OptionCommandRequest
+    Private Sub SORiskAssessment_Addin_OptionCommandRequest(ByVal t As SOAddInExtensionBase.SOAppOptionsCommandEnum) Handles MyBase.Addin_OptionCommandRequest
         Select Case t
             Case appEditSpellCheck
                 DoSpellCheck(True)
@@ -205,14 +205,14 @@ Partial Public NotInheritable Class SORiskAssessment
         ' IsLoading stays True until AfterAllLoadEventsComplete. Until then RequestHandleFocus
         ' returns without updating the host's command states.
         _App.IsLoading = True
-        _Interface = _App.Inferface
+        _Interface = _App.WorkspaceInterface
         _SelectedItems = _App.Items.SelectedItems
         UndoRedo = _App.UndoRedo 'Must be called after _App is set.
         UndoRedo.Clear()
     End Sub
 
     ' This event will be fired when the session end
-    Private Sub SORIskAssessment_Addin_SessionEnd() Handles MyBase.Addin_SessionEnd
+    Private Sub SORiskAssessment_Addin_SessionEnd() Handles MyBase.Addin_SessionEnd
         _SelectedItems = Nothing
         _Interface = Nothing
         UndoRedo = Nothing
@@ -220,7 +220,7 @@ Partial Public NotInheritable Class SORiskAssessment
     End Sub
 
     ' This event will be fired when the session starts
-    Private Sub SORIskAssessment_Addin_SessionStart() Handles MyBase.Addin_SessionStart
+    Private Sub SORiskAssessment_Addin_SessionStart() Handles MyBase.Addin_SessionStart
         StartNewApplication()
         btnRemove.Enabled = False
         AddIn.SupportsOptionCommand(appEditPasteAfter, True)
@@ -229,12 +229,12 @@ Partial Public NotInheritable Class SORiskAssessment
 
     ' This event will be triggered after both load and the addin to
     ' to host has completed
-    Private Sub SORIskAssessment_Addin_AfterAllLoadEventsComplete() Handles MyBase.Addin_AfterAllLoadEventsComplete
+    Private Sub SORiskAssessment_Addin_AfterAllLoadEventsComplete() Handles MyBase.Addin_AfterAllLoadEventsComplete
         _App.IsLoading = False
     End Sub
 
     ' This event is triggered when the user clicks the containers toolbar
-    Private Sub ToolBar1_ButtonClick(ByVal z As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
+    Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
         ' Any error raised while adding or redrawing is ignored, and the click does nothing
         ' further.
         On Error Resume Next
@@ -248,11 +248,11 @@ Partial Public NotInheritable Class SORiskAssessment
             ' The toolbar's Remove button goes through the same Delete path as the menu and host
             ' command.
             Case "Delete", "Remove"
-                SORIskAssessment_Addin_OptionCommandRequest(appEditDelete)
+                SORiskAssessment_Addin_OptionCommandRequest(appEditDelete)
         End Select
     End Sub
 
-    Private Sub SORIskAssessment_Addin_OnPrintRequest(ByVal eP As QuaneDex.Addin.Arguments.SOPrintArguments) Handles MyBase.Addin_OnPrintRequest
+    Private Sub SORiskAssessment_Addin_OnPrintRequest(ByVal eP As QuaneDex.Addin.Arguments.SOPrintArguments) Handles MyBase.Addin_OnPrintRequest
         Dim mProvider As New PrintCoreAdapter
         '       Here we set cancel property of the event to true. If this event is not overridden then
         '       QuaneDex will complete the print process and print each cell of the grid
@@ -285,7 +285,7 @@ Partial Public NotInheritable Class SORiskAssessment
     End Sub
 
     ' This event will be fired when the addin is required to load data
-    Private Sub SORIskAssessment_Addin_DataLoadRequest(ByVal e As QuaneDex.Addin.Arguments.SOIOLoadArgument) Handles MyBase.Addin_DataLoadRequest
+    Private Sub SORiskAssessment_Addin_DataLoadRequest(ByVal e As QuaneDex.Addin.Arguments.SOIOLoadArgument) Handles MyBase.Addin_DataLoadRequest
         Cursor.Current = Cursors.WaitCursor
         AddIn.ReportStatus("Loading...")
         Try
@@ -296,7 +296,7 @@ Partial Public NotInheritable Class SORiskAssessment
 
     ' This event will be fired when the addin is required to save
     ' data in to the local host in which the addin is hosted.
-    Private Sub SORIskAssessment_Addin_DataSaveRequest(ByVal e As QuaneDex.Addin.Arguments.SOIOSaveArgument) Handles MyBase.Addin_DataSaveRequest
+    Private Sub SORiskAssessment_Addin_DataSaveRequest(ByVal e As QuaneDex.Addin.Arguments.SOIOSaveArgument) Handles MyBase.Addin_DataSaveRequest
         Try
             'Save all data into e.AddinData
 
@@ -307,7 +307,7 @@ Partial Public NotInheritable Class SORiskAssessment
         End Try
     End Sub
 
-    Private Sub ContextMenu1_Popup(ByVal z As Object, ByVal e As System.EventArgs) Handles ContextMenu1.Popup
+    Private Sub ContextMenu1_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContextMenu1.Popup
         Dim SelectedItemCount As Boolean = _App.Items.SelectedItems.Count > 0
         With _App.Items
             MenuItemPaste.Enabled = .ClipBoardFormatIsValid
@@ -317,37 +317,37 @@ Partial Public NotInheritable Class SORiskAssessment
             ' Select All, Expand All and Collapse All are enabled only while there is at least one
             ' group.
             MenuItemSelectAll.Enabled = .Items.Count > 0
-            MenuCollaspeAll.Enabled = MenuItemSelectAll.Enabled
-            MenuExapndAll.Enabled = MenuItemSelectAll.Enabled
+            MenuCollapseAll.Enabled = MenuItemSelectAll.Enabled
+            MenuExpandAll.Enabled = MenuItemSelectAll.Enabled
             MenuRename.Enabled = SelectedItemCount
         End With
     End Sub
 
-    Private Sub MenuItemPaste_Click(ByVal z As Object, ByVal e As System.EventArgs) Handles MenuItemPaste.Click
-        SORIskAssessment_Addin_OptionCommandRequest(appEditPaste)
+    Private Sub MenuItemPaste_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemPaste.Click
+        SORiskAssessment_Addin_OptionCommandRequest(appEditPaste)
     End Sub
 
-    Private Sub MenuItemDelete_Click(ByVal z As Object, ByVal e As System.EventArgs) Handles MenuItemDelete.Click
-        SORIskAssessment_Addin_OptionCommandRequest(appEditDelete)
+    Private Sub MenuItemDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemDelete.Click
+        SORiskAssessment_Addin_OptionCommandRequest(appEditDelete)
     End Sub
 
-    Private Sub MenuItemCopy_Click(ByVal z As Object, ByVal e As System.EventArgs) Handles MenuItemCopy.Click
-        SORIskAssessment_Addin_OptionCommandRequest(appEditCopy)
+    Private Sub MenuItemCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemCopy.Click
+        SORiskAssessment_Addin_OptionCommandRequest(appEditCopy)
     End Sub
 
-    Private Sub MenuItemCut_Click(ByVal z As Object, ByVal e As System.EventArgs) Handles MenuItemCut.Click
-        SORIskAssessment_Addin_OptionCommandRequest(appEditCut)
+    Private Sub MenuItemCut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemCut.Click
+        SORiskAssessment_Addin_OptionCommandRequest(appEditCut)
     End Sub
 
-    Private Sub MenuItemSelectAll_Click(ByVal z As Object, ByVal e As System.EventArgs) Handles MenuItemSelectAll.Click
-        SORIskAssessment_Addin_OptionCommandRequest(appEditSelectAll)
+    Private Sub MenuItemSelectAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemSelectAll.Click
+        SORiskAssessment_Addin_OptionCommandRequest(appEditSelectAll)
     End Sub
 
     ''' <summary>
     ''' _App must exist before the controls are created. Setting Title.Text inside
     ''' InitializeComponent raises Title_TextChanged, which calls _App.UpdateTitle.
     ''' </summary>
-    Private Sub SORIskAssessment_Addin_AddinStart() Handles MyBase.Addin_AddinStart
+    Private Sub SORiskAssessment_Addin_AddinStart() Handles MyBase.Addin_AddinStart
         StartNewApplication()
         InitializeComponent()
     End Sub
@@ -356,11 +356,11 @@ Partial Public NotInheritable Class SORiskAssessment
         Nodetitle = AddIn.Title
     End Sub
 
-    Private Sub TextBox1_KeyUp(ByVal z As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyUp
+    Private Sub txtSubject_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSubject.KeyUp
         _App.UpdateTitle()
     End Sub
 
-    Private Sub TextBox1_GotFocus(ByVal z As Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
+    Private Sub txtSubject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSubject.GotFocus
         _App.Items.DeSelectAll()
         _App.Redraw()
         SetAddinFocus()
@@ -377,14 +377,14 @@ Partial Public NotInheritable Class SORiskAssessment
         End Try
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal z As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+    Private Sub txtSubject_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSubject.TextChanged
         With _App
-            .Subject = TextBox1.Text
+            .Subject = txtSubject.Text
             .UpdateTitle()
         End With
     End Sub
 
-    Private Sub TextBox1_DragOver(ByVal z As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TextBox1.DragOver
+    Private Sub txtSubject_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtSubject.DragOver
         ' Make sure the Data is text before allowing a drop.
         If e.Data.GetDataPresent(DataFormats.Text) Then
             e.Effect = DragDropEffects.All
@@ -393,19 +393,19 @@ Partial Public NotInheritable Class SORiskAssessment
         End If
     End Sub
 
-    Private Sub TextBox1_DragDrop(ByVal z As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TextBox1.DragDrop
+    Private Sub txtSubject_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtSubject.DragDrop
         If e.Data.GetDataPresent(DataFormats.Text) Then
             Try
                 Dim mData As String = CStr(e.Data.GetData(DataFormats.Text))
                 Try : mData = mData.Substring(0, 75) : Catch : End Try
-                TextBox1.Text = mData
+                txtSubject.Text = mData
                 _App.UpdateTitle()
             Catch
             End Try
         End If
     End Sub
 
-    Private Sub SORIskAssessment_GotFocus(ByVal z As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
+    Private Sub SORiskAssessment_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
         SetAddinFocus()
     End Sub
 
@@ -457,7 +457,7 @@ Partial Public NotInheritable Class SORiskAssessment
         End Get
     End Property
 
-    Private Sub TextBox1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.LostFocus
+    Private Sub txtSubject_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSubject.LostFocus
         Try
             If Me.FindForm Is Nothing Then Exit Sub
             Me.FindForm.KeyPreview = True
@@ -498,7 +498,7 @@ Partial Public NotInheritable Class SORiskAssessment
     End Sub
 
     Private Sub WorkSpace_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Workspace.Paint
-        Dim mRenderArgs As New RenderArgment
+        Dim mRenderArgs As New RenderArgument
         Dim TotalHeight As Integer = _App.Items.GetTotalHeight
         ' Lowering Maximum below can pull Value down with it, so the position is put back below.
         Dim ScrollPosition As Integer = VScrollBar1.Value
@@ -678,7 +678,7 @@ Partial Public NotInheritable Class SORiskAssessment
     End Sub
 
     Private WithEvents _App As RiskApplication
-    Private WithEvents _Interface As WorkspaceInteface
+    Private WithEvents _Interface As WorkspaceInterface
 
 #Region "Selected Items Collection Changes"
     Private WithEvents _SelectedItems As CollectionBase
@@ -773,7 +773,7 @@ Partial Public NotInheritable Class SORiskAssessment
         End Select
     End Sub
 
-    Private Sub MenuExapndAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuExapndAll.Click
+    Private Sub MenuExpandAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuExpandAll.Click
         With _App
             .Items.ExpandAll()
             .Dirty()
@@ -781,9 +781,9 @@ Partial Public NotInheritable Class SORiskAssessment
         End With
     End Sub
 
-    Private Sub MenuCollaspeAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuCollaspeAll.Click
+    Private Sub MenuCollapseAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuCollapseAll.Click
         With _App
-            .Items.CollaspeAll()
+            .Items.CollapseAll()
             .Dirty()
             .Redraw()
         End With
@@ -823,7 +823,7 @@ Partial Public NotInheritable Class SORiskAssessment
         ' is left alone.
         If _App.IsBusy Then Exit Sub
         ' The host title is "subject - risk title", for example "Plant - 12".
-        Dim mTitle As String = TextBox1.Text & " - " & Title.Text
+        Dim mTitle As String = txtSubject.Text & " - " & Title.Text
 
         ' Paint calls UpdateTitle on every repaint. Comparing first means the document is only
         ' marked dirty when the title text really changes, not on each redraw.

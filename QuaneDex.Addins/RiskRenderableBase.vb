@@ -204,7 +204,7 @@ Partial Public Class RiskRenderableBase
     ''' <summary>
     ''' The base class ignores the argument and returns only its own height.
     ''' </summary>
-    Friend Overridable Function GetTotalHeight(ByVal IncludeCollasped As Object) As Integer
+    Friend Overridable Function GetTotalHeight(ByVal IncludeCollapsed As Object) As Integer
         Return CurrentHeight
     End Function
 
@@ -304,11 +304,11 @@ Partial Public Class RiskRenderableBase
 
     End Sub
 
-    Friend Overridable Sub DrawDragDrop(ByVal e As RenderArgment)
+    Friend Overridable Sub DrawDragDrop(ByVal e As RenderArgument)
 
     End Sub
 
-    Friend Overridable Sub Draw(ByVal e As RenderArgment)
+    Friend Overridable Sub Draw(ByVal e As RenderArgument)
 
     End Sub
 
@@ -338,11 +338,11 @@ Partial Public Class RiskRenderableBase
         Else
             'toggle button clicked
             If ExpansionBounds.Contains(New Point(e.X, e.Y)) Then
-                ToggleExpandCollaspe()
+                ToggleExpandCollapse()
             Else
                 'click not on toggle button 
                 If Me.RiskApplication.SelectedKeys.Alt Then
-                    Me.RiskApplication.Items.ToogleSelectItem(Me)
+                    Me.RiskApplication.Items.ToggleSelectItem(Me)
 
                 Else
                     Me.RiskApplication.Items.DeSelectAll()
@@ -406,7 +406,7 @@ Partial Public Class RiskRenderableBase
         If TitleBounds.Contains(p) Then
             EditLabel()
         ElseIf Not ExpansionBounds.Contains(p) Then
-            If Not Me.RiskApplication.SelectedKeys.Alt Then ToggleExpandCollaspe()
+            If Not Me.RiskApplication.SelectedKeys.Alt Then ToggleExpandCollapse()
         End If
 
     End Sub
@@ -420,7 +420,7 @@ Partial Public Class RiskRenderableBase
 
     End Sub
 
-    Friend Overridable Sub CollaspeAll()
+    Friend Overridable Sub CollapseAll()
         Expanded = False
     End Sub
 
@@ -428,7 +428,7 @@ Partial Public Class RiskRenderableBase
         Expanded = True
     End Sub
 
-    Friend Sub ToggleExpandCollaspe()
+    Friend Sub ToggleExpandCollapse()
         Expanded = Not Expanded
 
         With Me.RiskApplication

@@ -58,7 +58,7 @@ Public Class RiskGroups
         End If
     End Sub
 
-    Friend Sub ToogleSelectItem(ByVal e As RiskRenderableBase)
+    Friend Sub ToggleSelectItem(ByVal e As RiskRenderableBase)
         e.Selected = Not e.Selected
         SelectDeSelectItem(e)
     End Sub
@@ -203,7 +203,7 @@ Public Class RiskGroups
 
     End Property
     Friend Overrides Function CalculateRisk() As AveragerItem
-        Dim CalulateRiskAverage As New AveragerItem
+        Dim RiskAverage As New AveragerItem
         Dim itemgroup As RiskGroup
         Dim item As RiskItem
         For Each itemgroup In Items
@@ -211,12 +211,12 @@ Public Class RiskGroups
             ' overall average spans all items across groups.
             itemgroup.CalculateRisk()
             For Each item In itemgroup.Items
-                CalulateRiskAverage.Add(item.CalculateRisk)
+                RiskAverage.Add(item.CalculateRisk)
             Next
         Next
 
-        Me.Risk = CalulateRiskAverage.GetRiskAverage()
-        Return CalulateRiskAverage
+        Me.Risk = RiskAverage.GetRiskAverage()
+        Return RiskAverage
 
     End Function
 
@@ -251,12 +251,12 @@ Public Class RiskGroups
             _ActiveItemKey = Value
         End Set
     End Property
-    Friend Overloads Function GetTotalHeight(ByVal IncludeCollasped As Boolean) As Integer
+    Friend Overloads Function GetTotalHeight(ByVal IncludeCollapsed As Boolean) As Integer
         ' CurrentHeight is reset first so repeated calls do not add to an earlier total.
         CurrentHeight = 0
         Dim rg As RiskGroup
         For Each rg In Items
-            CurrentHeight = CurrentHeight + rg.GetTotalHeight(IncludeCollasped)
+            CurrentHeight = CurrentHeight + rg.GetTotalHeight(IncludeCollapsed)
         Next
         Return CurrentHeight
     End Function
@@ -486,11 +486,11 @@ Public Class RiskGroups
         RaiseEvent AfterNewItemRemoved(Key)
     End Sub
 
-    Friend Overrides Sub Draw(ByVal e As RenderArgment)
+    Friend Overrides Sub Draw(ByVal e As RenderArgument)
 
 
         ' VisibleOnly repaints what the last full pass drew, without recalculating risk.
-        If e.DrawMode = RenderArgment.EnumRedrawMode.VisibleOnly Then
+        If e.DrawMode = RenderArgument.EnumRedrawMode.VisibleOnly Then
 
 
             Dim ri As RiskRenderableBase
@@ -602,12 +602,12 @@ Public Class RiskGroups
         Return h
     End Function
 
-    Friend Overrides Sub CollaspeAll()
+    Friend Overrides Sub CollapseAll()
         Expanded = False
 
         Dim z As RiskGroup
         For Each z In Items
-            z.CollaspeAll()
+            z.CollapseAll()
         Next
 
     End Sub

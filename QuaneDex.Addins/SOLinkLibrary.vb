@@ -175,7 +175,7 @@ Partial Public NotInheritable Class SOLinkLibrary
     End Sub
 
     Private Sub _App_OnLoadDataComplete() Handles _App.OnLoadDataComplete
-        TextBox1.Text = _App.Subject
+        txtSubject.Text = _App.Subject
         If _App.LastSelectedItem = Nothing Then Exit Sub
         If ListView1.Items.ContainsKey(_App.LastSelectedItem) Then ListView1.Items(_App.LastSelectedItem).Selected = True
     End Sub
@@ -269,10 +269,10 @@ Partial Public NotInheritable Class SOLinkLibrary
         _App.OpenItem(CStr(ListView1.SelectedItems(0).Tag))
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
-        AddIn.Title = TextBox1.Text
-        If _App.Subject = TextBox1.Text Then Exit Sub
-        _App.Subject = TextBox1.Text
+    Private Sub txtSubject_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSubject.TextChanged
+        AddIn.Title = txtSubject.Text
+        If _App.Subject = txtSubject.Text Then Exit Sub
+        _App.Subject = txtSubject.Text
         _App.IsDirty = True
     End Sub
 #End Region

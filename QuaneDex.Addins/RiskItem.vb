@@ -318,7 +318,7 @@ Public Class RiskItem
         DrawIndicator(e)
     End Sub
 
-    Friend Overrides Sub Draw(ByVal e As RenderArgment)
+    Friend Overrides Sub Draw(ByVal e As RenderArgument)
 
         e.ParentBounds = GetNextDrawBounds(e.ParentBounds)
         ' Indents the item 31 pixels under its group and keeps a 2-pixel margin top and bottom.

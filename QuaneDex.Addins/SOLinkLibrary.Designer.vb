@@ -9,7 +9,7 @@ Partial Class SOLinkLibrary
     Friend WithEvents btnRemove As System.Windows.Forms.ToolBarButton
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Subject As System.Windows.Forms.Label
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtSubject As System.Windows.Forms.TextBox
     Friend WithEvents ListView1 As System.Windows.Forms.ListView
 
     Private Sub InitializeComponent()
@@ -21,7 +21,7 @@ Partial Class SOLinkLibrary
         Me.btnRemove = New System.Windows.Forms.ToolBarButton("Remove Selected")
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.Subject = New System.Windows.Forms.Label
-        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.txtSubject = New System.Windows.Forms.TextBox
         Me.ListView1 = New System.Windows.Forms.ListView
         Me.btnAdd.Tag = "Add"
         Me.btnEdit.Tag = "Edit"
@@ -35,9 +35,9 @@ Partial Class SOLinkLibrary
         Me.Subject.Text = "Subject :"
         Me.Subject.Location = New System.Drawing.Point(8, 8)
         Me.Subject.Size = New System.Drawing.Size(56, 20)
-        Me.TextBox1.Location = New System.Drawing.Point(64, 6)
-        Me.TextBox1.Size = New System.Drawing.Size(320, 22)
-        Me.Panel1.Controls.Add(Me.TextBox1)
+        Me.txtSubject.Location = New System.Drawing.Point(64, 6)
+        Me.txtSubject.Size = New System.Drawing.Size(320, 22)
+        Me.Panel1.Controls.Add(Me.txtSubject)
         Me.Panel1.Controls.Add(Me.Subject)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel1.Height = 34

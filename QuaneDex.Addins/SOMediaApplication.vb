@@ -618,7 +618,7 @@ Friend Class SOMediaApplication
         f.Dispose()
     End Sub
 
-    Friend Sub FireMediaItemRemoved(ByVal MediaItemKey As String, Optional ByVal CatagoryKey As String = "")
+    Friend Sub FireMediaItemRemoved(ByVal MediaItemKey As String, Optional ByVal CategoryKey As String = "")
         If Not IsLoading Then RaiseEvent AfterMediaItemRemoved(MediaItemKey)
     End Sub
     Friend Sub HandleFocus()
@@ -737,16 +737,16 @@ Friend Class SOMediaApplication
     End Function
 
 
-    Private Sub UndoRedoObject_OnRedoStateChange(ByVal Supported As Boolean) Handles UndoRedo.OnRedoStateChange
+    Private Sub UndoRedo_OnRedoStateChange(ByVal Supported As Boolean) Handles UndoRedo.OnRedoStateChange
         ' Undo and redo are reported as available only while the list has focus.
         RaiseEvent OnRedoStateChange(Supported And FocusMode = EnumFocusMode.ListFocus)
     End Sub
 
-    Private Sub UndoRedoObject_OnUndoStateChange(ByVal Supported As Boolean) Handles UndoRedo.OnUndoStateChange
+    Private Sub UndoRedo_OnUndoStateChange(ByVal Supported As Boolean) Handles UndoRedo.OnUndoStateChange
         RaiseEvent OnUndoStateChange(Supported And FocusMode = EnumFocusMode.ListFocus)
     End Sub
 
-    Private Sub UndoRedoObject_OnUndoRedoRequest(ByVal e As QuaraNor.UndoRedoUnit) Handles UndoRedo.OnUndoRedoRequest
+    Private Sub UndoRedo_OnUndoRedoRequest(ByVal e As QuaraNor.UndoRedoUnit) Handles UndoRedo.OnUndoRedoRequest
         ' On Error Resume Next lets a failing step fall through, so IsBusy is always reset to
         ' False at the end.
         On Error Resume Next

@@ -13,14 +13,14 @@ Friend Class RiskApplication
     ''' <summary>
     ''' Draw sets this before raising OnRedraw, so redraw handlers read the requested mode here.
     ''' </summary>
-    Friend DrawMode As RenderArgment.EnumRedrawMode = RenderArgment.EnumRedrawMode.Full
+    Friend DrawMode As RenderArgument.EnumRedrawMode = RenderArgument.EnumRedrawMode.Full
     Friend WithEvents UndoRedo As New QuaraNor.QuaraNorApplication
     Friend SelectedKeys As New KeyStructure
     Private _IsLoading As Boolean
     Private _IsDirty As Boolean
     Private _IsSelecting As Boolean
     Private _Configuration As New Configuration
-    Private WithEvents _Inferface As New WorkspaceInteface
+    Private WithEvents _WorkspaceInterface As New WorkspaceInterface
     Private _IsBusy As Boolean = False
     Private UndoRedoState As New QuaraNor.UndoRedoUnit
 
@@ -157,7 +157,7 @@ Friend Class RiskApplication
     End Sub
 
 
-    Private Sub Draw(ByVal m As RenderArgment.EnumRedrawMode)
+    Private Sub Draw(ByVal m As RenderArgument.EnumRedrawMode)
         DrawMode = m
         Try
             RaiseEvent OnRedraw()
@@ -167,11 +167,11 @@ Friend Class RiskApplication
     End Sub
 
     Friend Sub Redraw()
-        Draw(RenderArgment.EnumRedrawMode.Full)
+        Draw(RenderArgument.EnumRedrawMode.Full)
     End Sub
 
     Friend Sub RedrawVisible()
-        Draw(RenderArgment.EnumRedrawMode.VisibleOnly)
+        Draw(RenderArgument.EnumRedrawMode.VisibleOnly)
     End Sub
 
     Friend Sub ReportItemAdded(ByVal e As RiskRenderableBase)
@@ -328,13 +328,13 @@ Friend Class RiskApplication
     End Sub
 
 
-    Friend ReadOnly Property Inferface() As WorkspaceInteface
+    Friend ReadOnly Property WorkspaceInterface() As WorkspaceInterface
         Get
-            If _Inferface Is Nothing Then
-                _Inferface = New WorkspaceInteface
+            If _WorkspaceInterface Is Nothing Then
+                _WorkspaceInterface = New WorkspaceInterface
             End If
 
-            Return _Inferface
+            Return _WorkspaceInterface
         End Get
     End Property
 
@@ -380,7 +380,7 @@ Friend Class RiskApplication
     End Sub
 
     Friend Sub Clear()
-        With Inferface
+        With WorkspaceInterface
             .Clear()
         End With
         With Items
@@ -411,7 +411,7 @@ Friend Class RiskApplication
 
     Private Sub _Items_AfterNewItemRemoved(ByVal Key As String) Handles _Items.AfterNewItemRemoved
         ' Interface entries share keys with items, so a removed item's entry goes too.
-        Inferface.Remove(Key)
+        WorkspaceInterface.Remove(Key)
         Dirty()
     End Sub
 

@@ -6,7 +6,7 @@ Imports System.Drawing
 ''' Settings for one render pass. DrawMode defaults to Full, so a caller that sets nothing redraws
 ''' everything.
 ''' </summary>
-Friend Class RenderArgment
+Friend Class RenderArgument
     Friend Enum EnumRedrawMode
         Full
         VisibleOnly
@@ -14,7 +14,7 @@ Friend Class RenderArgment
     Friend Graphics As Graphics
     Friend WorkSpace As Rectangle
     Friend ParentBounds As Rectangle
-    Friend DrawCollaspedItems As Boolean
+    Friend DrawCollapsedItems As Boolean
     Friend ScrollValue As Integer
     Friend DrawMode As EnumRedrawMode = EnumRedrawMode.Full
 End Class

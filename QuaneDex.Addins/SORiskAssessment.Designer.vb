@@ -22,7 +22,7 @@ Partial Class SORiskAssessment
     Friend WithEvents ToolBar1 As System.Windows.Forms.ToolBar
     Friend WithEvents btnNew As System.Windows.Forms.ToolBarButton
     Friend WithEvents btnRemove As System.Windows.Forms.ToolBarButton
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtSubject As System.Windows.Forms.TextBox
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Subject As System.Windows.Forms.Label
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
@@ -37,8 +37,8 @@ Partial Class SORiskAssessment
     Friend WithEvents VScrollBar1 As System.Windows.Forms.VScrollBar
     Friend WithEvents MenuAddGroup As System.Windows.Forms.MenuItem
     Friend WithEvents MenuAddRiskItem As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuExapndAll As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuCollaspeAll As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuExpandAll As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuCollapseAll As System.Windows.Forms.MenuItem
     Friend WithEvents MenuRename As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuDeactivate As System.Windows.Forms.MenuItem
@@ -66,13 +66,13 @@ Partial Class SORiskAssessment
         Me.MenuItem1 = New System.Windows.Forms.MenuItem
         Me.MenuItemSelectAll = New System.Windows.Forms.MenuItem
         Me.MenuItem3 = New System.Windows.Forms.MenuItem
-        Me.MenuExapndAll = New System.Windows.Forms.MenuItem
-        Me.MenuCollaspeAll = New System.Windows.Forms.MenuItem
+        Me.MenuExpandAll = New System.Windows.Forms.MenuItem
+        Me.MenuCollapseAll = New System.Windows.Forms.MenuItem
         Me.ToolBar1 = New System.Windows.Forms.ToolBar
         Me.btnAddGroup = New System.Windows.Forms.ToolBarButton
         Me.btnNew = New System.Windows.Forms.ToolBarButton
         Me.btnRemove = New System.Windows.Forms.ToolBarButton
-        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.txtSubject = New System.Windows.Forms.TextBox
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.Panel2 = New System.Windows.Forms.Panel
         Me.Title = New System.Windows.Forms.Label
@@ -94,7 +94,7 @@ Partial Class SORiskAssessment
         '
         'ContextMenu1
         '
-        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuAddGroup, Me.MenuAddRiskItem, Me.MenuItem2, Me.MenuItemCut, Me.MenuItemCopy, Me.MenuItemPaste, Me.MenuItemDelete, Me.MenuRename, Me.MenuItem1, Me.MenuItemSelectAll, Me.MenuItem3, Me.MenuActivate, Me.MenuDeactivate, Me.MenuItem6, Me.MenuExapndAll, Me.MenuCollaspeAll})
+        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuAddGroup, Me.MenuAddRiskItem, Me.MenuItem2, Me.MenuItemCut, Me.MenuItemCopy, Me.MenuItemPaste, Me.MenuItemDelete, Me.MenuRename, Me.MenuItem1, Me.MenuItemSelectAll, Me.MenuItem3, Me.MenuActivate, Me.MenuDeactivate, Me.MenuItem6, Me.MenuExpandAll, Me.MenuCollapseAll})
         '
         'MenuAddGroup
         '
@@ -151,15 +151,15 @@ Partial Class SORiskAssessment
         Me.MenuItem3.Index = 10
         Me.MenuItem3.Text = "-"
         '
-        'MenuExapndAll
+        'MenuExpandAll
         '
-        Me.MenuExapndAll.Index = 14
-        Me.MenuExapndAll.Text = "Expand All"
+        Me.MenuExpandAll.Index = 14
+        Me.MenuExpandAll.Text = "Expand All"
         '
-        'MenuCollaspeAll
+        'MenuCollapseAll
         '
-        Me.MenuCollaspeAll.Index = 15
-        Me.MenuCollaspeAll.Text = "Collaspe All"
+        Me.MenuCollapseAll.Index = 15
+        Me.MenuCollapseAll.Text = "Collapse All"
         '
         'ToolBar1
         '
@@ -191,16 +191,16 @@ Partial Class SORiskAssessment
         Me.btnRemove.Tag = "Remove"
         Me.btnRemove.Text = "Remove Selected"
         '
-        'TextBox1
+        'txtSubject
         '
-        Me.TextBox1.AllowDrop = True
-        Me.TextBox1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TextBox1.Location = New System.Drawing.Point(64, 8)
-        Me.TextBox1.MaxLength = 49
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(256, 22)
-        Me.TextBox1.TabIndex = 10
-        Me.TextBox1.Text = ""
+        Me.txtSubject.AllowDrop = True
+        Me.txtSubject.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtSubject.Location = New System.Drawing.Point(64, 8)
+        Me.txtSubject.MaxLength = 49
+        Me.txtSubject.Name = "txtSubject"
+        Me.txtSubject.Size = New System.Drawing.Size(256, 22)
+        Me.txtSubject.TabIndex = 10
+        Me.txtSubject.Text = ""
         '
         'Panel1
         '
@@ -235,7 +235,7 @@ Partial Class SORiskAssessment
         '
         'Panel3
         '
-        Me.Panel3.Controls.Add(Me.TextBox1)
+        Me.Panel3.Controls.Add(Me.txtSubject)
         Me.Panel3.Controls.Add(Me.Subject)
         Me.Panel3.Dock = System.Windows.Forms.DockStyle.Left
         Me.Panel3.Location = New System.Drawing.Point(0, 0)

@@ -3,7 +3,7 @@
 ''' wrapper swallows any exception a handler throws, so a failing handler never reaches the
 ''' caller.
 ''' </summary>
-Public Class WorkspaceInteface
+Public Class WorkspaceInterface
 
     Friend Delegate Sub OnAddCategoryNodeEventHandler(ByVal n As RiskItem)
     Friend Event OnAddCategoryNode As OnAddCategoryNodeEventHandler
