@@ -30,7 +30,7 @@ Public Class GraphicsHelper
                 Else
                     .AddEllipse(BaseRect)
                 End If
-            Catch ex As Exception
+            Catch
                 'Arc can return cryptic errors
                 .AddEllipse(BaseRect)
             Finally
@@ -128,7 +128,6 @@ Public Class GraphicsHelper
 
 
         Dim DarkColor As Color = DarkenColor(c, 70)
-        Dim DarkColor2 As Color = LightenColor(DarkColor, 70)
         Dim f As Single = 2.0
         Dim leftside As Rectangle
         Dim rightside As Rectangle
@@ -202,7 +201,7 @@ Public Class GraphicsHelper
             e.FillRectangle(fill, Area)
         Catch
         Finally
-            If Not fill Is Nothing Then fill.Dispose()
+            If fill IsNot Nothing Then fill.Dispose()
         End Try
     End Sub
 
@@ -254,8 +253,7 @@ Public Class GraphicsHelper
                                 New Point((Area.Right), (Area.Bottom))}
 
 
-        'hyroglyphetic but much cleaner
-        e.FillClosedCurve(New SolidBrush(c), CType(IIf(LeftSide, cp1, cp2), Point()))
+        e.FillClosedCurve(New SolidBrush(c), If(LeftSide, cp1, cp2))
     End Sub
 
 End Class

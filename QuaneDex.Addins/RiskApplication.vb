@@ -22,7 +22,6 @@ Friend Class RiskApplication
     Private _Configuration As New Configuration
     Private WithEvents _WorkspaceInterface As New WorkspaceInterface
     Private _IsBusy As Boolean = False
-    Private UndoRedoState As New QuaraNor.UndoRedoUnit
 
 
     Friend ActionMode As EnumActionMode = EnumActionMode.None
@@ -149,7 +148,7 @@ Friend Class RiskApplication
         End Try
         ' Dirty and Redraw run only after a BeginEditLabel, so repeated EndEditLabel calls do
         ' not mark the workspace dirty again.
-        If PreviouslyEditingLabel = True Then
+        If PreviouslyEditingLabel Then
             Dirty()
             Redraw()
         End If
@@ -182,7 +181,7 @@ Friend Class RiskApplication
 
         End Try
         ' Items added while loading, selecting or busy do not set the dirty flag.
-        If IsBusy = False Then
+        If Not IsBusy Then
             IsDirty = True
         End If
 
@@ -204,8 +203,6 @@ Friend Class RiskApplication
             .Title = "Save As..."
         End With
         If OFD.ShowDialog() = DialogResult.Cancel Then
-            s = Nothing
-
             OFD.Dispose()
             Exit Sub
         End If
@@ -257,7 +254,7 @@ Friend Class RiskApplication
         Set(ByVal Value As Boolean)
             ' OnIsDirty fires before the field is updated, so handlers still read the old
             ' value. Clearing the flag never raises it.
-            If Value = True And _IsLoading = False Then RaiseEvent OnIsDirty()
+            If Value And Not _IsLoading Then RaiseEvent OnIsDirty()
             _IsDirty = Value
         End Set
     End Property
@@ -295,7 +292,7 @@ Friend Class RiskApplication
     Friend Sub HandleFocus()
         ' Skipped during load. Each event has its own Try so a failing focus handler still
         ' lets undo/redo state events fire.
-        If _IsLoading = True Then Exit Sub
+        If _IsLoading Then Exit Sub
         Try
             RaiseEvent RequestHandleFocus()
         Catch
@@ -318,7 +315,7 @@ Friend Class RiskApplication
 
         Try
 
-            If IsLoading = False Then
+            If Not IsLoading Then
                 RaiseEvent OnIsDirty()
             End If
         Catch
@@ -380,15 +377,9 @@ Friend Class RiskApplication
     End Sub
 
     Friend Sub Clear()
-        With WorkspaceInterface
-            .Clear()
-        End With
-        With Items
-            .Clear()
-        End With
-        With UndoRedo
-            .Clear()
-        End With
+        WorkspaceInterface.Clear()
+        Items.Clear()
+        UndoRedo.Clear()
 
     End Sub
 
@@ -398,7 +389,7 @@ Friend Class RiskApplication
     ''' </summary>
     Friend Sub ActivateDeActivate(ByVal e As Boolean)
         With Me
-            If e = True Then
+            If e Then
                 .Items.Activate()
             Else
                 .Items.DeActivate()
@@ -423,7 +414,7 @@ Friend Class RiskApplication
     Friend Function ToDataSet() As DataSet
 
         Dim ds As DataSet
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim h As New SODataHelper
 
         ds = Items.ToDataSet
@@ -497,7 +488,7 @@ Friend Class RiskApplication
         Reset()
         IsDirty = False
         ' A dataset with no tables gets a default of three risk items and three groups.
-        If CType(d.Tables, InternalDataCollectionBase).Count = 0 Then
+        If d.Tables.Count = 0 Then
             With Me.Items
                 .AddNewRiskItem()
                 .AddNewRiskItem()

@@ -173,7 +173,6 @@ Public Class RiskGroup
         DrawIndicator(e)
 
     End Sub
-    Dim CanReDrawSubItems As Boolean = True
     Friend Overrides Sub Draw(ByVal e As RenderArgument)
 
         Dim i As RiskItem
@@ -185,7 +184,6 @@ Public Class RiskGroup
         e.ParentBounds.Y + 1, e.ParentBounds.Width - 4, _
         e.ParentBounds.Height - 2)
 
-        CanReDrawSubItems = False
         ' Only a group that shows in the clip area is painted and registered with Parent. Its
         ' entries are still visited, and each one tests its own bounds.
         If e.Graphics.Clip.IsVisible(CurrentBounds) Then
@@ -199,7 +197,6 @@ Public Class RiskGroup
                 i.Draw(e)
             Next
         End If
-        CanReDrawSubItems = True
 
     End Sub
 

@@ -28,8 +28,6 @@ Public Class RiskGroups
 
     Private WithEvents _Items As New CollectionBase
 
-    Private _Key As String
-    Private _Title As String
     Private _Parent As RiskApplication
     Private _ActiveItemKey As String
 
@@ -110,7 +108,7 @@ Public Class RiskGroups
         ' Placeholder items go into the active group (or a new one) with fresh keys, so they
         ' cannot clash with the originals still in this list.
         orphangroup = z.GetRiskGroup("OrphanGroup")
-        If Not orphangroup Is Nothing Then
+        If orphangroup IsNot Nothing Then
             Dim orphanitem As RiskItem
             For Each orphanitem In orphangroup.Items
                 orphanitem.ReissueKey()
@@ -135,8 +133,8 @@ Public Class RiskGroups
         Dim d As New DataObject
         Dim itemgroups As New RiskGroups
         Dim item As RiskRenderableBase
-        Dim itm1 As New RiskGroup
-        Dim itms As New RiskItem
+        Dim itm1 As RiskGroup
+        Dim itms As RiskItem
         Dim grp1 As New RiskGroup
 
         ' This placeholder group collects selected items whose own group is not also selected, so
@@ -303,7 +301,7 @@ Public Class RiskGroups
         ' be removed.
         DrawnItems.Clear()
         Dim i As Int32 = SelectedItems.Count
-        Dim t As Int32 = 0
+        Dim t As Int32
         Dim z As RiskRenderableBase
         ' Items are removed in the first pass and groups in the second, so an item's parent group
         ' can still be looked up when the item is removed.
@@ -328,7 +326,6 @@ Public Class RiskGroups
             Next
 
             i = SelectedItems.Count
-            t = 0
             If (i > 0) Then
 
                 For t = i To 1 Step -1
@@ -342,7 +339,7 @@ Public Class RiskGroups
             End If
             DeSelectAll()
 
-            If Not _Parent Is Nothing Then _Parent.Redraw()
+            If _Parent IsNot Nothing Then _Parent.Redraw()
         End If
     End Sub
 
@@ -465,7 +462,7 @@ Public Class RiskGroups
         ' Parent is set before the group enters the collection.
         c.Parent = Me
         c = CType(Items.Add(c, c.Key), RiskGroup)
-        If Not Parent Is Nothing Then
+        If Parent IsNot Nothing Then
             Parent.ReportItemAdded(c)
         End If
         Return c
@@ -572,14 +569,14 @@ Public Class RiskGroups
 
         Dim itm As New RiskItem
         Dim dg As New RiskGroup
-        Dim tone As DataTable = d.Tables(dg.GetTableName())
+        Dim GroupTable As DataTable = d.Tables(dg.GetTableName())
         Dim dr As DataRow
 
         ' Without a group table nothing is loaded; loaded groups are added after any already in
         ' the list.
-        If Not tone Is Nothing Then
+        If GroupTable IsNot Nothing Then
 
-            For Each dr In tone.Rows
+            For Each dr In GroupTable.Rows
 
                 dg = New RiskGroup
                 dg.LoadFromRow(dr)

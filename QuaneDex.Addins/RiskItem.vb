@@ -40,14 +40,12 @@ Public Class RiskItem
             Dim values() As String = Value.Split(New Char() {";"c})
 
             Dim n As Integer
-            Dim idx As Integer
             ' The string needs at least one entry per point or indexing fails; extra entries are
             ' ignored. Points change in place, so a bad entry leaves the earlier points already
             ' updated.
             For n = 0 To FactorPoints.Length - 1
-                idx = n
-                FactorPoints(idx).X = CInt(values(n).Split(New Char() {","c})(0))
-                FactorPoints(idx).Y = CInt(values(n).Split(New Char() {","c})(1))
+                FactorPoints(n).X = CInt(values(n).Split(New Char() {","c})(0))
+                FactorPoints(n).Y = CInt(values(n).Split(New Char() {","c})(1))
             Next
 
         End Set
@@ -89,13 +87,12 @@ Public Class RiskItem
     End Function
 
     Private Sub DrawSlider(ByVal g As Graphics)
-        Dim myBounds As New Rectangle( _
+        ' MouseDown hit-tests these bounds, so they reflect the last expanded paint and stay empty
+        ' before it.
+        SliderBounds = New Rectangle( _
             CurrentBounds.X + 50, _
             CurrentBounds.Y + 26 + 12, _
                100, 20)
-        ' MouseDown hit-tests these bounds, so they reflect the last expanded paint and stay empty
-        ' before it.
-        SliderBounds = myBounds
 
 
         Dim sliderRect As Rectangle = SliderBounds
@@ -173,7 +170,6 @@ Public Class RiskItem
 
         Dim lineBorderBack As Color = lineBorder
         Dim lineDataShadow As Color = Color.Red
-        Dim textHintFore As Color = Color.White
 
         If SimpleStyle Then
             ' Only the inline style sets the bounds MouseDown uses to open the factor menu.
@@ -264,36 +260,26 @@ Public Class RiskItem
                             New SolidBrush(Color.White), _
                             p(n).X, p(n).Y - 10)
             Next
-
-            Dim xHint As Integer = CInt((b.Height / 12))
-
-            For n = 0 To FactorPoints.Length - 1
-                e.DrawString( _
-                            "[ " & FactorPoints(n).Y & " ]", _
-                            Style.Font, _
-                            New SolidBrush(textHintFore), _
-                            p(n).X, p(n).Y - 10)
-            Next
         End If
 
     End Sub
 
     Friend Function GetCurvePoints(ByVal r As Rectangle) As Point()
         Dim y As Integer = CInt(r.Y + r.Height * 0.75)
-        Dim yRate As Object = y - r.Y
+        Dim yRate As Integer = y - r.Y
         ' All five points share one Y, so the curve is a flat line raised by Factor/FactorHigh
         ' above the baseline at 75% height. E.g. r.Y=0 and Height=40 give a baseline at 30, and
         ' half of FactorHigh puts the line at 15.
         Return New Point() { _
-                New Point(r.X, y - (Factor / Range.FactorHigh) * (yRate)), _
-            New Point(CInt(r.X + r.Width * 0.25), y - (Factor / Range.FactorHigh) * (yRate)), _
-            New Point(CInt(r.X + r.Width * 0.5), y - (Factor / Range.FactorHigh) * (yRate)), _
-            New Point(CInt(r.X + r.Width * 0.75), y - (Factor / Range.FactorHigh) * (yRate)), _
-            New Point(r.Right, y - (Factor / Range.FactorHigh) * (yRate))}
+                New Point(r.X, y - (Factor / Range.FactorHigh) * yRate), _
+            New Point(CInt(r.X + r.Width * 0.25), y - (Factor / Range.FactorHigh) * yRate), _
+            New Point(CInt(r.X + r.Width * 0.5), y - (Factor / Range.FactorHigh) * yRate), _
+            New Point(CInt(r.X + r.Width * 0.75), y - (Factor / Range.FactorHigh) * yRate), _
+            New Point(r.Right, y - (Factor / Range.FactorHigh) * yRate)}
     End Function
 
     Friend Function GetFactorGraphBounds(ByVal r As Rectangle) As Rectangle
-        Dim b As New Rectangle(r.X, r.Y, r.Width, r.Height)
+        Dim b As Rectangle = r
         With b
             ' Trims 9% of the width from each side, e.g. width 30 loses CInt(2.7)=3 per side and
             ' becomes 24.
@@ -373,12 +359,10 @@ Public Class RiskItem
             Exit Sub
         End If
 
-        Dim lookForPart As Boolean = True
-
-        ' Comparing with True is just the hit test. A press on the track jumps the thumb to the
-        ' click, and RankOnMouseDown becomes the baseline for dragging.
-        If lookForPart = (SliderPartBounds.Contains(New Point(e.X, e.Y)) Or _
-            SliderBounds.Contains(New Point(e.X, e.Y))) Then
+        ' A press on the track jumps the thumb to the click, and RankOnMouseDown becomes the
+        ' baseline for dragging.
+        If SliderPartBounds.Contains(New Point(e.X, e.Y)) Or _
+            SliderBounds.Contains(New Point(e.X, e.Y)) Then
 
             Rank = Range.ValidateRank(e.X - SliderBounds.X)
             RankOnMouseDown = Rank
@@ -395,10 +379,8 @@ Public Class RiskItem
     End Sub
 
     Friend Overrides Sub DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs, ByVal p As System.Drawing.Point)
-        Dim lookForPart As Boolean = True
         ' Double-clicks on the slider are swallowed so they don't reach the base handler.
-        If lookForPart = (SliderPartBounds.Contains(p) Or SliderBounds.Contains(p)) Then
-        Else
+        If Not (SliderPartBounds.Contains(p) Or SliderBounds.Contains(p)) Then
             MyBase.DoubleClick(sender, e, p)
         End If
     End Sub

@@ -257,7 +257,7 @@ Partial Public Class RiskRenderableBase
         Dim bm As New Bitmap(101, 1)
         Dim bmg As Graphics = Graphics.FromImage(bm)
         Dim r As RectangleF = bm.GetBounds(GraphicsUnit.Pixel)
-        Dim ie As New Rectangle(ExpansionBounds.X, ExpansionBounds.Y, ExpansionBounds.Width, ExpansionBounds.Height)
+        Dim ie As Rectangle = ExpansionBounds
         ' The gauge sits 16 pixels to the right of the expansion box, at the same size.
         ie.Offset(16, 0)
         bmg.FillRectangle(New Drawing2D.LinearGradientBrush(r, Color.Green, Color.Red, Drawing2D.LinearGradientMode.Horizontal), r)
@@ -268,8 +268,8 @@ Partial Public Class RiskRenderableBase
         If startAngle = 0 Then startAngle = -1
         Dim c As Color = bm.GetPixel(Me.Risk, 0)
 
-        g.DrawPie(New Pen(c), New Rectangle(ie.X, ie.Y, ie.Width, ie.Height), 0, 360)
-        g.FillPie(New SolidBrush(c), New Rectangle(ie.X, ie.Y, ie.Width, ie.Height), startAngle + 180, 180)
+        g.DrawPie(New Pen(c), ie, 0, 360)
+        g.FillPie(New SolidBrush(c), ie, startAngle + 180, 180)
     End Sub
 
     Friend Overridable Sub DrawExpansionArrow(ByVal e As Graphics)
@@ -439,8 +439,7 @@ Partial Public Class RiskRenderableBase
     End Sub
 
     Friend Sub ScrollIntoView()
-        If Me.IsGroupItem Then
-        Else
+        If Not Me.IsGroupItem Then
             ' The parent is expanded first so the item is visible when it is scrolled to.
             CType(Me, RiskItem).Parent.Expanded = True
         End If

@@ -104,7 +104,7 @@ Public Class SOMediaItems : Implements IEnumerable
         RaiseEvent BeforeNewMediaItemAdded()
         ' Or does not short-circuit, but Item(Key) returns Nothing for a missing or empty key,
         ' so an empty or duplicate key gets a fresh GUID and Modified is reset to Now.
-        If o.Key = vbNullString Or Not Item(o.Key) Is Nothing Then
+        If o.Key = vbNullString Or Item(o.Key) IsNot Nothing Then
             With o
                 .Key = CreateGUID()
                 .Modified = Now
@@ -287,7 +287,7 @@ Friend Class SOMediaItem
                 ' Trim throws on Nothing. The catch then stores Nothing, and the type is still
                 ' recomputed from it.
                 _MediaLocation = Value.Trim
-            Catch ex As Exception
+            Catch
                 _MediaLocation = Value
             End Try
             _ItemType = GetMediaType(_MediaLocation)
@@ -446,12 +446,12 @@ Friend Class SOMediaItem
 
     Friend Function IsUrl(ByVal URL As String) As Boolean
 
-        Dim iPos1 As Integer = InStr(UCase(URL), UCase("tp://"))
-        Dim iPos2 As Integer = InStr(UCase(URL), UCase("tps://"))
+        Dim iPos1 As Integer = InStr(UCase(URL), "TP://")
+        Dim iPos2 As Integer = InStr(UCase(URL), "TPS://")
         IsUrl = False
 
-        If iPos1 > 0 And InStr(UCase(URL), UCase(".")) > 0 And iPos1 < 5 Then IsUrl = True
-        If iPos2 > 0 And InStr(UCase(URL), UCase(".")) > 0 And iPos2 < 5 Then IsUrl = True
+        If iPos1 > 0 And InStr(URL, ".") > 0 And iPos1 < 5 Then IsUrl = True
+        If iPos2 > 0 And InStr(URL, ".") > 0 And iPos2 < 5 Then IsUrl = True
 
     End Function
 

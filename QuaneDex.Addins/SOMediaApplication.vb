@@ -133,7 +133,7 @@ Friend Class SOMediaApplication
         ' source URL. A failure partway through a list keeps the items already added and skips the
         ' rest of that list.
         URLs = HTMLObject.ParseHTML(HTMLParsed.FullHTML, SOHTMLHelper.EnumExpressionKey.EnumParseImages)
-        If Not URLs Is Nothing Then
+        If URLs IsNot Nothing Then
             Dim URL As Object
             Try
                 For Each URL In URLs
@@ -143,7 +143,7 @@ Friend Class SOMediaApplication
             End Try
         End If
         URLs = HTMLObject.ParseHTML(HTMLParsed.FullHTML, SOHTMLHelper.EnumExpressionKey.EnumParseLinks)
-        If Not URLs Is Nothing Then
+        If URLs IsNot Nothing Then
             Dim URL As Object
             Try
                 For Each URL In URLs
@@ -210,7 +210,7 @@ Friend Class SOMediaApplication
             _IsDirty = Value
             ' OnIsDirty fires every time True is set outside loading, not only on the change from
             ' False.
-            If Value = True And Not IsLoading Then
+            If Value And Not IsLoading Then
                 RaiseEvent OnIsDirty()
             End If
         End Set
@@ -480,7 +480,6 @@ Friend Class SOMediaApplication
     Friend Sub RenameMediaItem(ByVal MediaItemKey As String, ByVal NewTitle As String, Optional ByVal FireChangeEvent As Boolean = False)
         Dim u As New QuaraNor.UndoRedoUnit
         Dim OldTitle As String = _Items.Item(MediaItemKey).Title
-        Dim UndoGUID As String
 
 
         ' OldState is taken before the title changes and NewState after. MediaItemKey must exist,
@@ -594,10 +593,7 @@ Friend Class SOMediaApplication
     End Sub
     Friend Sub OpenInNewWindow(ByVal Key As String)
         Try
-            Try
-                System.Diagnostics.Process.Start(_Items.Item(Key).MediaLocation)
-            Catch
-            End Try
+            System.Diagnostics.Process.Start(_Items.Item(Key).MediaLocation)
         Catch
         End Try
     End Sub
@@ -607,7 +603,6 @@ Friend Class SOMediaApplication
         Dim o As New SOMediaItem
         ' The editor works on a copy, so Cancel leaves the stored item untouched.
         o.CopyFrom(_Items.Item(Key))
-        Dim choice As Boolean = True
         Dim f As New frmLinkLibraryEditor
         f.Text = "Edit link"
         Select Case f.StartUp(o)
@@ -708,22 +703,21 @@ Friend Class SOMediaApplication
         On Error Resume Next
         'Recursive
         If Not FirstTimeInLoop Then ActiveLinkElement = Nothing
-        If Not ActiveLinkElement Is Nothing Then Exit Sub
+        If ActiveLinkElement IsNot Nothing Then Exit Sub
         Dim i As Integer
         ' Only documents with more than one frame are searched frame by frame. Otherwise the
         ' focused element counts only if it is an A or IMG tag.
         If d.frames.length > 1 Then
             For i = 0 To d.frames.length - 1
                 LocateActiveLink(d.frames.item(i).document, False)
-                If Not ActiveLinkElement Is Nothing Then Exit Sub
+                If ActiveLinkElement IsNot Nothing Then Exit Sub
             Next
-        ElseIf UCase(d.activeElement.tagName) = UCase("A") Or UCase(d.activeElement.tagName) = UCase("IMG") Then
+        ElseIf UCase(d.activeElement.tagName) = "A" Or UCase(d.activeElement.tagName) = "IMG" Then
             ActiveLinkElement = d.activeElement
         End If
     End Sub
 
     Friend Function CreateImageLinkTitle(ByVal iImg As mshtml.HTMLImg, Optional ByVal ForceReturnBaseFilename As Boolean = False) As String
-        Dim f As New RALMETEC.Utility.FileOperations
         Dim u As New RALMETEC.Utility.PathOperations
         Dim T As String
         T = u.GetFileNameFromPath(iImg.src)

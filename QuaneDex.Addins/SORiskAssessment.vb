@@ -118,15 +118,14 @@ Partial Public NotInheritable Class SORiskAssessment
 
     Private Sub _App_RequestHandleFocus() Handles _App.RequestHandleFocus
         If _App.IsLoading Then Exit Sub
-        ' Despite its name, this holds whether anything is selected.
-        Dim SelectedItemCount As Boolean = _App.Items.SelectedItems.Count > 0
+        Dim HasSelection As Boolean = _App.Items.SelectedItems.Count > 0
         With AddIn
             .SupportsOptionCommand(appEditSpellCheck, True)
-            .SupportsOptionCommand(appEditCopy, SelectedItemCount)
-            .SupportsOptionCommand(appEditDelete, SelectedItemCount)
+            .SupportsOptionCommand(appEditCopy, HasSelection)
+            .SupportsOptionCommand(appEditDelete, HasSelection)
             'choose File| Page Setup from the options box.
             .SupportsOptionCommand(appFilePageSetup, False)
-            .SupportsOptionCommand(appEditCut, SelectedItemCount)
+            .SupportsOptionCommand(appEditCut, HasSelection)
             .SupportsOptionCommand(appEditPaste, _App.Items.ClipBoardFormatIsValid)
             .SupportsOptionCommand(appFileSaveImage, True)
             .SupportsOptionCommand(appEditSelectAll, True)
@@ -138,7 +137,7 @@ Partial Public NotInheritable Class SORiskAssessment
             .SupportsOptionCommand(appFileExport, True)
         End With
 
-        btnRemove.Enabled = SelectedItemCount
+        btnRemove.Enabled = HasSelection
     End Sub
 
     Private Sub SetAddinFocus(Optional ByVal i As RiskApplication.EnumFocusMode = RiskApplication.EnumFocusMode.Workspace)
@@ -257,11 +256,11 @@ Partial Public NotInheritable Class SORiskAssessment
         '       Here we set cancel property of the event to true. If this event is not overridden then
         '       QuaneDex will complete the print process and print each cell of the grid
         eP.Cancel = True
-        Dim CartonText As String = _App.Items.ToText
+        Dim PrintText As String = _App.Items.ToText
         ' A 1x1 bitmap only supplies a Graphics object for measuring. The real bitmap is then
         ' sized to fit the whole text.
         Dim gr As Graphics = Graphics.FromImage(New Bitmap(1, 1))
-        Dim sizef As SizeF = gr.MeasureString(CartonText, New RiskItem().Style.Font)
+        Dim sizef As SizeF = gr.MeasureString(PrintText, New RiskItem().Style.Font)
 
         ' Bitmap needs a positive width and height. Printing is only enabled while at least one
         ' group exists.
@@ -270,7 +269,7 @@ Partial Public NotInheritable Class SORiskAssessment
         gr = Graphics.FromImage(img)
 
         gr.Clear(Color.White)
-        gr.DrawString(CartonText, New RiskItem().Style.Font, New SolidBrush(Color.Black), 0, 0)
+        gr.DrawString(PrintText, New RiskItem().Style.Font, New SolidBrush(Color.Black), 0, 0)
 
         Select Case eP.Mode
             Case QuaneDex.Addin.Arguments.SOPrintArguments.PrintMode.SOPrintImmediate
@@ -308,18 +307,18 @@ Partial Public NotInheritable Class SORiskAssessment
     End Sub
 
     Private Sub ContextMenu1_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContextMenu1.Popup
-        Dim SelectedItemCount As Boolean = _App.Items.SelectedItems.Count > 0
+        Dim HasSelection As Boolean = _App.Items.SelectedItems.Count > 0
         With _App.Items
             MenuItemPaste.Enabled = .ClipBoardFormatIsValid
-            MenuItemCut.Enabled = SelectedItemCount
-            MenuItemCopy.Enabled = SelectedItemCount
-            MenuItemDelete.Enabled = SelectedItemCount
+            MenuItemCut.Enabled = HasSelection
+            MenuItemCopy.Enabled = HasSelection
+            MenuItemDelete.Enabled = HasSelection
             ' Select All, Expand All and Collapse All are enabled only while there is at least one
             ' group.
             MenuItemSelectAll.Enabled = .Items.Count > 0
             MenuCollapseAll.Enabled = MenuItemSelectAll.Enabled
             MenuExpandAll.Enabled = MenuItemSelectAll.Enabled
-            MenuRename.Enabled = SelectedItemCount
+            MenuRename.Enabled = HasSelection
         End With
     End Sub
 
@@ -570,10 +569,7 @@ Partial Public NotInheritable Class SORiskAssessment
         ' MouseUp, Click and DoubleClick all look up the item at the last MouseMove position, not
         ' at the event's own position.
         Dim mItem As RiskRenderableBase = _App.Items.GetItemAtPoint(MousePoint)
-        If mItem Is Nothing Then
-        Else
-            mItem.MouseUp(sender, e)
-        End If
+        If mItem IsNot Nothing Then mItem.MouseUp(sender, e)
         _App.ClearActionMode()
         _App.UpdateTitle()
     End Sub
@@ -655,7 +651,7 @@ Partial Public NotInheritable Class SORiskAssessment
     End Sub
 
     Private Sub TextItemEditor_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextItemEditor.TextChanged
-        If _App.CurrentEditingItem Is Nothing = False Then
+        If _App.CurrentEditingItem IsNot Nothing Then
             _App.CurrentEditingItem.Title = TextItemEditor.Text
             ' An emptied editor gives the item the title "New Risk Item", so an item title is
             ' never left empty. The editor itself still shows empty text.
@@ -827,7 +823,7 @@ Partial Public NotInheritable Class SORiskAssessment
 
         ' Paint calls UpdateTitle on every repaint. Comparing first means the document is only
         ' marked dirty when the title text really changes, not on each redraw.
-        If Not mTitle = AddIn.Title Then
+        If mTitle <> AddIn.Title Then
             AddIn.Title = mTitle
             'comment out the below line to allow dirty flag in root file.
             _App.Dirty()

@@ -1,24 +1,3 @@
-Imports System
-Imports System.Windows.Forms
-Imports System.Drawing
-
-''' <summary>
-''' Settings for one render pass. DrawMode defaults to Full, so a caller that sets nothing redraws
-''' everything.
-''' </summary>
-Friend Class RenderArgument
-    Friend Enum EnumRedrawMode
-        Full
-        VisibleOnly
-    End Enum
-    Friend Graphics As Graphics
-    Friend WorkSpace As Rectangle
-    Friend ParentBounds As Rectangle
-    Friend DrawCollapsedItems As Boolean
-    Friend ScrollValue As Integer
-    Friend DrawMode As EnumRedrawMode = EnumRedrawMode.Full
-End Class
-
 #Region "RALMETECCollectionBase"
 ''' <summary>
 ''' Keyed wrapper over a VB Collection that raises events around changes. Positions are 1-based, and
@@ -42,13 +21,13 @@ End Class
     ''' </summary>
     Default ReadOnly Property Exist(ByVal Key As String) As Boolean
         Get
-            Return (Not Item(Key) Is Nothing)
+            Return Item(Key) IsNot Nothing
         End Get
     End Property
 
     Default ReadOnly Property Exist(ByVal index As Integer) As Boolean
         Get
-            Return (Not Item(index) Is Nothing)
+            Return Item(index) IsNot Nothing
         End Get
     End Property
 
