@@ -280,7 +280,7 @@ Public Class RiskGroup
         s = Size.Round(e.MeasureString(GetRiskTitle, Style.Font))
         ' The title starts 38 px in and is centred in a 26 px row. For example, text 14 px high is
         ' offset (26 − 14) / 2 = 6 px down.
-        b.Offset(38, (26 - s.Height) / 2)
+        b.Offset(38, (StandardHeight - s.Height) / 2)
 
         TitleBounds = Rectangle.FromLTRB(b.Left, b.Top _
         , b.Left + s.Width, b.Top + s.Height)

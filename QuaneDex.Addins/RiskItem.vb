@@ -79,7 +79,7 @@ Public Class RiskItem
         ' 78 leaves room below the 26-pixel header for the slider at Y+38 and the factor box at
         ' Y+36.
         If Expanded Then Return 78
-        Return 26
+        Return StandardHeight
     End Function
 
     Friend Overrides Function GetTotalHeight() As Integer
@@ -91,7 +91,7 @@ Public Class RiskItem
         ' before it.
         SliderBounds = New Rectangle( _
             CurrentBounds.X + 50, _
-            CurrentBounds.Y + 26 + 12, _
+            CurrentBounds.Y + StandardHeight + 12, _
                100, 20)
 
 
@@ -330,7 +330,7 @@ Public Class RiskItem
         b = CurrentBounds
         Dim zSize As Size = Size.Round(e.MeasureString(s, Style.Font))
         ' Centres the text in the 26-pixel header row, e.g. a 14-pixel font is offset by 6.
-        b.Offset(38, CInt((26 - zSize.Height) / 2))
+        b.Offset(38, CInt((StandardHeight - zSize.Height) / 2))
         TitleBounds = Rectangle.FromLTRB(b.Left, b.Top, b.Left + zSize.Width, b.Top + zSize.Height)
 
         e.DrawString(s, Style.Font, New SolidBrush(Color.Black), b.X, b.Y)

@@ -845,7 +845,7 @@ Friend Class SOMediaApplication
             ' caught, and the clipboard is left unchanged.
             m = Items(CStr(l.SelectedItems(0).Tag))
             d.SetData(DataFormats.Text, m.MediaLocation)
-            If Not d Is Nothing Then
+            If d IsNot Nothing Then
                 ' Passing True keeps the data on the clipboard after the application exits.
                 Clipboard.SetDataObject(d, True)
             End If

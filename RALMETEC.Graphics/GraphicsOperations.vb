@@ -448,7 +448,7 @@ Public Class GraphicsOperations
 
         ' Without aspect ratio the passes above are discarded, and the image is stretched to
         ' exactly MaxWidth x MaxHeight.
-        If (KeepAspectRatio = False) Then
+        If Not KeepAspectRatio Then
             sourceSize.Width = CType(MaxWidth, Integer)
             sourceSize.Height = CType(MaxHeight, Integer)
         End If

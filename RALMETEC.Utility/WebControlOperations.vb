@@ -16,7 +16,7 @@ ByVal hiddenFieldInitialValue As String)
         Dim key As String
         ' Every posted field is registered again under its own name with its posted value, but for
         ' the page's own state fields ("__VIEWSTATE" and the like), which the page renders itself.
-        For Each key In CType(p.Request.Form, NameObjectCollectionBase).Keys
+        For Each key In p.Request.Form.Keys
             If Left(key, 2) <> "__" Then RenderHiddenFields(p, key, p.Request.Form(key))
         Next
         ' The named field starts with its initial value; once posted, it keeps the posted one.
