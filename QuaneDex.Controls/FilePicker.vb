@@ -526,7 +526,7 @@ Public Class FilePicker
         ResizeControls()
     End Sub
 
-    Private Function BuildPathBasedOnSelectedTab() As Object
+    Private Function GetSelectedFilePath() As Object
         Try
             ' SelectedItems(0) throws when the change was a deselection, so Nothing is
             ' returned instead.
@@ -540,7 +540,7 @@ Public Class FilePicker
 
         Try
             ' A deselection gives Nothing here, and raises AfterNoFileSelected.
-            Dim Path As Object = BuildPathBasedOnSelectedTab()
+            Dim Path As Object = GetSelectedFilePath()
             If Path Is Nothing Then SelectNoFile() Else SelectFile(CStr(Path))
         Catch
         End Try

@@ -81,7 +81,7 @@ Public Class SOImageListManager
     End Property
 
 
-    Public Property Imagelist() As System.Windows.Forms.ImageList
+    Public Property ImageList() As System.Windows.Forms.ImageList
         Set(ByVal Value As System.Windows.Forms.ImageList)
             ' Clear disposes the current list and empties the names, so after a new list is set no
             ' name maps to any of its images.

@@ -94,7 +94,7 @@ Public Class DrawingPad
 		Using g As Graphics = picCanvas.CreateGraphics
 			g.DrawImage(m_Bitmap, 0, 0)
 		End Using
-		DrawImage(m_Bitmap)
+		ShowImage(m_Bitmap)
 	End Sub
 
 	Dim m_Bitmap As Bitmap
@@ -119,7 +119,7 @@ Public Class DrawingPad
 	Public Sub ClearCanvas()
 		AllocateBitmap()
 	End Sub
-	Private Sub DrawImage(ByVal b As Bitmap)
+	Private Sub ShowImage(ByVal b As Bitmap)
 		picCanvas.Image = b
 	End Sub
 	Private Sub picCanvas_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picCanvas.MouseMove
@@ -128,7 +128,7 @@ Public Class DrawingPad
 			' segment.
 			.SetMouseState(e)
 			.Draw(m_Graphics)
-			DrawImage(m_Bitmap)
+			ShowImage(m_Bitmap)
 			If .IsDrawing Then _ImageChanged = True
 		End With
 	End Sub

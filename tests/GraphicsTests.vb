@@ -78,7 +78,7 @@ Public Class ImageListTests
         List.Add(New Bitmap(16, 16), "RED")
         List.Add(SystemIcons.Information, "Info")
         List.Add(New Bitmap(16, 16), Color.White, "Blue")
-        Assert.Equal(3, List.Imagelist.Images.Count)
+        Assert.Equal(3, List.ImageList.Images.Count)
         Assert.Equal(2, List.GetIndex("blue"))
         Assert.Equal("info", List.GetKey(1))
         Assert.NotNull(List.GetImage("Info"))
